@@ -92,6 +92,8 @@ Public Class FibonacciForm
             ' progress report fires.
             update1 = 1
         Next n
+        ' The last cycle's values are stored after its final report inside ComputeFibonacci.
+        bw.ReportProgress(highestPercentageReached)
 
     End Sub
     Private Sub backgroundWorker1_ProgressChanged(ByVal sender As Object, ByVal e As ProgressChangedEventArgs) Handles BackgroundWorker1.ProgressChanged

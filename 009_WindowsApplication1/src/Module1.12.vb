@@ -2,12 +2,10 @@
 ''' Shared scratch state; ardim is the highest index copied from each digit array, so callers'
 ''' arrays need at least ardim + 1 elements.
 ''' </summary>
-Module Module1
+Partial Module Module1
     Public Const ardim As Integer = 100
     Public lone As Integer
     Public ltwo As Integer
-    Public ione() As Long
-    Public itwo() As Long
 
     ''' <summary>
     ''' Remainder of a1 divided by n2 goes into mod3, with its length in dlmod3. The quotient lands

@@ -1,4 +1,4 @@
-Module Module1
+Partial Module Module1
 
     Public pow As Int64
     Public frontback_test

@@ -1,6 +1,5 @@
 Partial Module Module1
 
-    Public Const ardim As Integer = 100
 
     ''' <summary>
     ''' Integer square root of pin (lin groups) into rem2, with remainder pin - rem2^2 into prest.

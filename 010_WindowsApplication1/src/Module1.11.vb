@@ -1,5 +1,4 @@
-Module Module1
-    Public Const ardim = 100
+Partial Module Module1
 
     ''' <summary>
     ''' Signed compare of two digit arrays with digits at 1..lp, most significant at lp. The sign

@@ -10,7 +10,6 @@ Partial Module Module1
     'LIN=LIN1+LIN2-1 
     'THE ARRAY A(1), A(2), ..., A(LIN1) IS REPRESENTED
     'a(1)+a(2)*DIG+A(3)*DIG**2+...+A(lin1)*DIG**LIN1-1
-    Public Const ardim As Integer = 100
 
     Sub Add_C_Int_array(ByVal in1() As Long, ByVal lin1 As Integer, ByVal in2 As Long, ByVal padd() As Long, ByRef dladd As Integer)
         'To C add first array variable in1 size lin1 and number in2
@@ -166,6 +165,7 @@ Partial Module Module1
         Dim zero As String
         Dim temp
         Dim fpo As Integer
+        Dim tempdbl As Double
         Dim sig As String
         Dim trase = 0
         sig = ""

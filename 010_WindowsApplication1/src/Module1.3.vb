@@ -1,6 +1,6 @@
 Option Strict Off
 Option Explicit On
-Module Module1
+Partial Module Module1
     Public pow As Long
     Public Lcd As Integer
     Public frontback_test As Integer

@@ -1,5 +1,4 @@
 Partial Module Module1
-    Public Const ardim As Integer = 100
 
     ''' <summary>
     ''' Computes baseo^expo mod n33 by right-to-left binary exponentiation. Numbers are arrays of
