@@ -578,7 +578,7 @@ Partial Class PlanetForm
         Me.nProcT.Name = "nProcT"
         Me.nProcT.Size = New System.Drawing.Size(41, 20)
         Me.nProcT.TabIndex = 58
-        Me.nProcT.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.nProcT.TextAlign = System.Windows.Forms.HorizontalAlignment.Left
         Me.nProcT.Value = New Decimal(New Integer() {1, 0, 0, 0})
         '
         'HoldT
@@ -588,7 +588,7 @@ Partial Class PlanetForm
         Me.HoldT.Name = "HoldT"
         Me.HoldT.Size = New System.Drawing.Size(37, 20)
         Me.HoldT.TabIndex = 59
-        Me.HoldT.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.HoldT.TextAlign = System.Windows.Forms.HorizontalAlignment.Left
         Me.HoldT.Value = New Decimal(New Integer() {1, 0, 0, -2147483648})
         '
         'nplT
@@ -598,7 +598,7 @@ Partial Class PlanetForm
         Me.nplT.Name = "nplT"
         Me.nplT.Size = New System.Drawing.Size(39, 20)
         Me.nplT.TabIndex = 60
-        Me.nplT.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.nplT.TextAlign = System.Windows.Forms.HorizontalAlignment.Left
         Me.nplT.Value = New Decimal(New Integer() {10, 0, 0, 0})
         '
         'PlanetForm

@@ -138,7 +138,7 @@ Public Class PlanetForm
         StateTpp5.Text = state(5)
     End Sub
 
-    Private Sub nProcT_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles nProcT.Click
+    Private Sub nProcT_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles nProcT.ValueChanged
         Dim nprock As Integer
         ' Acts only after Start has set npreq. Raising the count starts the extra workers.
         ' Lowering it only blanks labels here; worker 1 cancels the surplus when it sees npreq
@@ -148,9 +148,9 @@ Public Class PlanetForm
             If nprock > np Then
                 Assign(nprock)
             End If
-            If npreq < np Then
+            If nprock < np Then
                 For nproci = 1 To npmax
-                    If npreq < nproci And np >= nproci Then
+                    If nprock < nproci And np >= nproci Then
                         Select Case nproci
                             ' nProcT's minimum is 1, so worker 1 is never in the stopped range.
                             Case 1
@@ -244,6 +244,10 @@ Public Class PlanetForm
             ElseIf state(1) = CancelSt Then
                 e.Cancel = True
                 state(1) = 0 'if desired
+                ' Slots above the cancelled ones may still hold Holdst from a hold.
+                For i = 2 To npmax
+                    If state(i) = Holdst Then state(i) = Endst
+                Next i
                 Exit Sub
             Else
                 itercnt(1) = itercnt(1) + 1
@@ -912,8 +916,10 @@ Public Class PlanetForm
     ''' </summary>
     Private Sub Assign(ByVal npreq As Object)
         Dim i As Integer
+        ' Worker 1 may adopt the new count while this loop still starts the others.
+        Dim np0 As Integer = np
         For i = 1 To npmax
-            If npreq >= i And np < i Then
+            If npreq >= i And np0 < i Then
                 Select Case i
                     Case 1
                         BackgroundWorkerpp1.RunWorkerAsync(i)

@@ -577,7 +577,7 @@ Partial Class PlanetPPForm
         Me.nProcT.Name = "nProcT"
         Me.nProcT.Size = New System.Drawing.Size(41, 20)
         Me.nProcT.TabIndex = 58
-        Me.nProcT.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.nProcT.TextAlign = System.Windows.Forms.HorizontalAlignment.Left
         Me.nProcT.Value = New Decimal(New Integer() {1, 0, 0, 0})
         '
         'HoldT
@@ -587,7 +587,7 @@ Partial Class PlanetPPForm
         Me.HoldT.Name = "HoldT"
         Me.HoldT.Size = New System.Drawing.Size(37, 20)
         Me.HoldT.TabIndex = 59
-        Me.HoldT.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.HoldT.TextAlign = System.Windows.Forms.HorizontalAlignment.Left
         Me.HoldT.Value = New Decimal(New Integer() {1, 0, 0, -2147483648})
         '
         'nplT
@@ -597,7 +597,7 @@ Partial Class PlanetPPForm
         Me.nplT.Name = "nplT"
         Me.nplT.Size = New System.Drawing.Size(39, 20)
         Me.nplT.TabIndex = 60
-        Me.nplT.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.nplT.TextAlign = System.Windows.Forms.HorizontalAlignment.Left
         Me.nplT.Value = New Decimal(New Integer() {10, 0, 0, 0})
         '
         'PlanetPPForm

@@ -95,7 +95,7 @@ Partial Class PlanetSForm
         Me.HoldT.Name = "HoldT"
         Me.HoldT.Size = New System.Drawing.Size(43, 20)
         Me.HoldT.TabIndex = 12
-        Me.HoldT.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.HoldT.TextAlign = System.Windows.Forms.HorizontalAlignment.Left
         Me.HoldT.Value = New Decimal(New Integer() {1, 0, 0, -2147483648})
         '
         'nplT
@@ -105,7 +105,7 @@ Partial Class PlanetSForm
         Me.nplT.Name = "nplT"
         Me.nplT.Size = New System.Drawing.Size(43, 20)
         Me.nplT.TabIndex = 13
-        Me.nplT.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.nplT.TextAlign = System.Windows.Forms.HorizontalAlignment.Left
         Me.nplT.Value = New Decimal(New Integer() {10, 0, 0, 0})
         '
         'PlanetSForm
