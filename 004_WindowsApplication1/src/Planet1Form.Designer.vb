@@ -68,7 +68,7 @@ Partial Class Planet1Form
         Me.nProcT.Size = New System.Drawing.Size(28, 20)
         Me.nProcT.TabIndex = 3
         Me.nProcT.Text = "0"
-        Me.nProcT.TextAlign = System.Windows.Forms.HorizontalAlignment.Left
+        Me.nProcT.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         '
         'tdeltaL
         '
@@ -103,7 +103,7 @@ Partial Class Planet1Form
         Me.nplT.Size = New System.Drawing.Size(30, 20)
         Me.nplT.TabIndex = 7
         Me.nplT.Text = "10"
-        Me.nplT.TextAlign = System.Windows.Forms.HorizontalAlignment.Left
+        Me.nplT.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         '
         'HoldL
         '
@@ -121,7 +121,7 @@ Partial Class Planet1Form
         Me.HoldT.Size = New System.Drawing.Size(28, 20)
         Me.HoldT.TabIndex = 10
         Me.HoldT.Text = "-1"
-        Me.HoldT.TextAlign = System.Windows.Forms.HorizontalAlignment.Left
+        Me.HoldT.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         '
         'Planet1Form
         '

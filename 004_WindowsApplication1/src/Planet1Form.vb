@@ -1217,7 +1217,11 @@ Partial Public Class Planet1Form
 
             For j = i To nplanets Step lnp
                 x(j) = x(j) + vx(j) * dt
-                y(j) = y(j) + vy(j) * dt
+                dxt = y(j) + vy(j) * dt
+                If y(j) < 0 And dxt > 0 Then
+                    Rev(j) = Rev(j) + 1
+                End If
+                y(j) = dxt
                 z(j) = z(j) + vz(j) * dt
                 pl_itercnt(j) = pl_itercnt(j) + 1
             Next
