@@ -59,6 +59,7 @@ Public Class PlanetTests
             Assert.Equal(" 2", f.rev1T.Text)
             Assert.InRange(Val(f.x1T.Text), 998, 1000)
             Assert.InRange(Val(f.y1T.Text), 0, 1)
+            Assert.Equal("999.999688187133", f.r1T.Text)
             places.Add(f.x1T.Text & f.y1T.Text & f.r1T.Text & f.x2T.Text & f.y2T.Text)
             EndRun(f)
             f.Close()

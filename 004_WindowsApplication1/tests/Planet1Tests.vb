@@ -110,6 +110,7 @@ Public Class Planet1Tests
         Assert.Equal(" 2", Text(f, "rev1T"))
         Assert.InRange(Val(Text(f, "x1T")), 998, 1000)
         Assert.InRange(Val(Text(f, "y1T")), 0, 1)
+        Assert.Equal("999.999688187133", Text(f, "r1T"))
         Dim held = f.pl_itercnt(1)
         Pump(0.3)
         Assert.Equal(held, f.pl_itercnt(1))

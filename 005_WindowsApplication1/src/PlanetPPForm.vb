@@ -136,6 +136,10 @@ Public Class PlanetPPForm
                     Test()
                     perfs(1) = "Canceled!"
                     Me.state(1) = StopSt
+                    ' Slots above the cancelled ones may still hold Holdst from a hold.
+                    For iproc = 2 To npmax
+                        If state(iproc) = Holdst Then state(iproc) = Endst
+                    Next
                     Me.np = 0
                     Exit Do
                 End If
@@ -290,6 +294,7 @@ ByVal e As System.EventArgs) Handles EndAsyncButton.Click
         If np <> 0 Then
             ' cancelreq makes Master cancel every process and leave its loop on its next pass.
             StartAsyncButton.Enabled = True : CancelAsyncButton.Enabled = False : tdeltaT.Enabled = True : nplT.Enabled = True : HoldT.Enabled = True : cancelreq = 1
+            nProcT.Enabled = True
             holdreq = 0
         Else
             End
