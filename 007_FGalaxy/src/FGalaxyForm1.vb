@@ -98,8 +98,8 @@ Public Class FGalaxyForm1
         Dim progname As String = "Fractal Galaxies Demonstration"
 
         buffersize = 2
-        ' Caps the starting slot at pictdim, the upper bound of the view arrays.
-        If picture1 >= pictdim Then picture1 = pictdim
+        ' Caps the starting slot below pictdim, so slot + 1 stays within the view arrays.
+        If picture1 >= pictdim Then picture1 = pictdim - 1
         GETScreen()
 
         sheight = My.Forms.FGalaxyForm2.PictureBox1.Height

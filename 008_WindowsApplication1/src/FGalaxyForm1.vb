@@ -133,8 +133,8 @@ Public Class FGalaxyForm1
         Dim progname As String = "Fractal Galaxies Demonstration"
 
         buffersize = 2
-        ' Picture slots only go up to pictdim.
-        If picture1 >= pictdim Then picture1 = pictdim
+        ' Picture slots only go up to pictdim, and slot + 1 is written too.
+        If picture1 >= pictdim Then picture1 = pictdim - 1
         GETScreen()
 
         sheight = FGalaxyForm2.PictureBox1.Height
@@ -263,6 +263,7 @@ Public Class FGalaxyForm1
         Do
             Application.DoEvents()
             Dim k3 As Integer
+            Dim nrows As Integer = np
             For k3 = 1 To np
                 ' Each pass hands np consecutive rows to the threads. Row nnin(1) is computed on
                 ' this thread, and nnin(2..4) go to workers 1..3. xstr1, dx, ystr1 and dy must
@@ -270,6 +271,8 @@ Public Class FGalaxyForm1
                 nnin(k3) = i1
                 i1 = i1 + istepy
                 state(k3) = StartSt
+                ' The last pass may have fewer rows left than threads.
+                If i1 = iendy + istepy Then nrows = k3 : Exit For
             Next k3
             ipt = nnin(1)
             TBcmax2.Text = Str(ipt)
@@ -305,7 +308,7 @@ Set_colour:
             state(1) = StopSt
             ' Waiting and copying in thread order keeps the rows in the order they were handed
             ' out. The file depends on this order.
-            For i2 = 1 To np
+            For i2 = 1 To nrows
 getout:
                 Application.DoEvents()
                 If state(i2) <> StopSt Then GoTo getout
@@ -363,7 +366,7 @@ getout:
             End If
             TBcmax1.Text = countmax
 
-        Loop Until (istepy = 1 And i1 >= iendy) Or (istepy = -1 And i1 <= iendy)
+        Loop Until (istepy = 1 And i1 > iendy) Or (istepy = -1 And i1 < iendy)
 
         If continuous = 0 Then
             FGalaxyForm2.PictureBox1.Image = bmp
