@@ -361,6 +361,7 @@ Partial Module Module1
                         If z1(j3) > 0 And j = 0 Then j = j3
                         x1(j3) = z1(j3)
                     Next j3
+                    LTi = j
                     '
                     Do While x1(1) Mod 2 <> LTcilin6
                         ' Residues whose lowest digit differs in parity from xval's lowest digit
@@ -397,6 +398,7 @@ Partial Module Module1
                                 If z1(j3) > 0 And j = 0 Then j = j3
                                 x1(j3) = z1(j3)
                             Next j3
+                            LTi = j
 
                         End If
                     Loop

@@ -77,6 +77,7 @@ Partial Module Module1
                         If n2(i) > 0 And dw2 = 0 Then dw2 = i
                         r1(i) = n2(i)
                     Next
+                    nm1 = dw2
 
                     ' Doubling goes on until the lowest limb has the same parity as xval. Each
                     ' skipped power still raises r3, so r3 stays equal to the exponent held in r1.
@@ -105,6 +106,7 @@ Partial Module Module1
                                 If n2(i) > 0 And dw2 = 0 Then dw2 = i
                                 r1(i) = n2(i)
                             Next
+                            nm1 = dw2
 
                         End If
                     Loop
@@ -209,6 +211,7 @@ Partial Module Module1
                         r1(i) = n2(i)
 
                     Next
+                    nm1 = dw2
 
                     ' Same parity skipping as above, and r3 counts every doubling.
                     Do While (r1(1) Mod 2) <> ll
@@ -236,6 +239,7 @@ Partial Module Module1
                                 If n2(i) > 0 And dw2 = 0 Then dw2 = i
                                 r1(i) = n2(i)
                             Next
+                            nm1 = dw2
                         End If
                     Loop
                 End If

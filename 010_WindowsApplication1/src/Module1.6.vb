@@ -103,7 +103,7 @@ Partial Module Module1
         End If
 
     End Sub
-    Sub FERMAT_array(ByVal in1() As Object, ByVal lin1 As Object, ByVal out1() As Object, ByVal lout1 As Object, ByVal out2() As Object, ByVal lout2 As Object, ByRef lc As Object)
+    Sub FERMAT_array(ByVal in1() As Object, ByVal lin1 As Object, ByVal out1() As Object, ByRef lout1 As Object, ByVal out2() As Object, ByRef lout2 As Object, ByRef lc As Object)
         Dim s() As Object
         Dim s1() As Object
         Dim n() As Object

@@ -116,11 +116,12 @@ Partial Module Module1
             ic(j2 + 1) = ic(j2 + 1) + ans2
             If sw = 1 Then Print_array("Add_array p3", ic, i + 1)
         Next j2
-        ' This sets the length to the highest positive group. If every group is zero, i keeps
-        ' max(lc1, lc2).
+        ' This sets the length to the highest positive group. If every group is zero, the
+        ' length is 1.
         For k = i + 1 To 1 Step -1
             If ic(k) > 0 Then i = k : Exit For
         Next k
+        If k = 0 Then i = 1
         ' The sign is carried only by the top group.
         ic(i) = Math.Abs(ic(i)) * ldum : 'Compensation for the subtraction sign change
         If sw = 1 Then Print_array("Add_array p3", ic, i + 1)
@@ -172,6 +173,7 @@ Partial Module Module1
         For k = i + 1 To 1 Step -1
             If ic(k) > 0 Then i = k : Exit For
         Next k
+        If k = 0 Then i = 1
         ic(i) = Math.Abs(ic(i)) * ldum : 'Compensation for the subtraction sign change
         If sw = 1 Then Print_Int_array("Add_Int_array p3", ic, i + 1)
         For ichange = 0 To ardim
