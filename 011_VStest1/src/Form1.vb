@@ -168,6 +168,8 @@ Public Class Form1
         If load1 = 0 Then
             load1 = 1
         End If
+        ' y and z are refilled each time worker 1 starts.
+        Init()
 ' This GoTo loop never ends on its own; the only ways out are the Return on cancellation or an
 ' exception.
 Dowork:

@@ -177,14 +177,13 @@ Public Class Form1
             ' no worker is inside its slice when np changes.
             If (np <> npreq) Then
                 If (npreq = -1) Then
-                    If (np > 0) Then
+                    If (np > 1) Then
                         ' While npreq is -1, one worker is cancelled per round, highest slot
-                        ' first. When np reaches 1 this flags worker 1 itself, which then exits at
-                        ' its cancel check below.
+                        ' first, down to slot 2.
                         state(np) = CancelSt
                         np = np - 1
                     Else
-                        ' When no worker remains, npreq is cleared and the process ends.
+                        ' When only worker 1 remains, npreq is cleared and the process ends.
                         npreq = 0
                         End
                     End If
