@@ -10,6 +10,7 @@ Public Class VStest2Tests
 
     ' Cancels the slots one per round of worker 1, top first, and waits until all have stopped.
     Private Sub CancelAll()
+        Assert.True(WaitFor(Function() f.np = f.npreq))
         While f.npreq > 0
             f.CancelAsyncButton.PerformClick()
             Assert.True(WaitFor(Function() f.np = f.npreq))
