@@ -35,4 +35,28 @@ Module UI
         t.Dispose()
         Return k = steps.Length
     End Function
+
+    ' Calls a control's protected event raiser, such as OnClick or OnMouseDown.
+    Sub Raise(ByVal target As Control, ByVal raiser As String, ByVal e As EventArgs)
+        GetType(Control).GetMethod(raiser, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(target, {e})
+    End Sub
+
+    ' Reads a private field or WithEvents property of a form, for controls the form makes in code.
+    Function Member(ByVal owner As Object, ByVal name As String) As Object
+        Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance
+        Dim p = owner.GetType().GetProperty(name, flags)
+        If p IsNot Nothing Then Return p.GetValue(owner)
+        Return owner.GetType().GetField(name, flags).GetValue(owner)
+    End Function
+
+    ' Sums the colours of an image's top-left square, weighted by column.
+    Function Checksum(ByVal image As Bitmap, ByVal size As Integer) As Long
+        Dim sum As Long = 0
+        For y = 0 To size - 1
+            For x = 0 To size - 1
+                sum += (image.GetPixel(x, y).ToArgb() And &HFFFFFF) * (x + 1)
+            Next
+        Next
+        Return sum
+    End Function
 End Module

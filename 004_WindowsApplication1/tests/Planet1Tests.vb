@@ -1,15 +1,6 @@
-Imports System.Reflection
 Imports WindowsApplication1
 
 Public Class Planet1Tests
-
-    ' Most controls of Planet1Form are private fields made in code.
-    Private Function Member(ByVal f As Planet1Form, ByVal name As String) As Object
-        Dim flags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
-        Dim p = GetType(Planet1Form).GetProperty(name, flags)
-        If p IsNot Nothing Then Return p.GetValue(f)
-        Return GetType(Planet1Form).GetField(name, flags).GetValue(f)
-    End Function
 
     Private Function Text(ByVal f As Planet1Form, ByVal name As String) As String
         Return Member(f, name).Text

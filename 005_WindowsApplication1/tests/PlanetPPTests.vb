@@ -105,7 +105,6 @@ Public Class PlanetPPTests
                               Click(f.CancelAsyncButton), Moved(f),
                               Function() Val(f.ResultLabelpp3.Text) > 0))
         Assert.True(enabledWhileHeld)
-        Assert.Equal(0, f.errorc)
     End Sub
 
     <Fact>

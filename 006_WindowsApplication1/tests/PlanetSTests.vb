@@ -1,15 +1,6 @@
-Imports System.Reflection
 Imports WindowsApplication1
 
 Public Class PlanetSTests
-
-    ' The buttons, labels and planet boxes of PlanetSForm are private fields made in code.
-    Private Function Member(ByVal f As PlanetSForm, ByVal name As String) As Object
-        Dim flags = BindingFlags.NonPublic Or BindingFlags.Instance
-        Dim p = GetType(PlanetSForm).GetProperty(name, flags)
-        If p IsNot Nothing Then Return p.GetValue(f)
-        Return GetType(PlanetSForm).GetField(name, flags).GetValue(f)
-    End Function
 
     Private Function Text(ByVal f As PlanetSForm, ByVal name As String) As String
         Return Member(f, name).Text

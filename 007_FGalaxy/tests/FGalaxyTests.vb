@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports FGalaxy
 
 Public Class FGalaxyTests
@@ -20,20 +19,8 @@ Public Class FGalaxyTests
         f1.ButtonStart.PerformClick()
     End Sub
 
-    ' Sums the colours of the rendered square.
-    Private Function Checksum(ByVal size As Integer) As Long
-        Dim bm As Bitmap = f2.PictureBox1.Image
-        Dim sum As Long = 0
-        For y = 0 To size - 1
-            For x = 0 To size - 1
-                sum += (bm.GetPixel(x, y).ToArgb() And &HFFFFFF) * (x + 1)
-            Next
-        Next
-        Return sum
-    End Function
-
     Private Sub Press(ByVal x As Integer, ByVal y As Integer, Optional ByVal handler As String = "OnMouseDown")
-        GetType(Control).GetMethod(handler, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f2.PictureBox1, {New MouseEventArgs(MouseButtons.Left, 1, x, y, 0)})
+        Raise(f2.PictureBox1, handler, New MouseEventArgs(MouseButtons.Left, 1, x, y, 0))
     End Sub
 
     <Fact>
@@ -41,7 +28,7 @@ Public Class FGalaxyTests
         Render(100)
         Assert.Equal(100, f2.PictureBox1.Width)
         Assert.Equal(100, f2.PictureBox1.Height)
-        Assert.Equal(2162094444049, Checksum(100))
+        Assert.Equal(2162094444049, Checksum(f2.PictureBox1.Image, 100))
         Assert.Equal("1", f1.TBpicture.Text)
         Assert.Equal("-0.5", f1.TBxcenter.Text)
         Assert.Equal("0", f1.TBycenter.Text)

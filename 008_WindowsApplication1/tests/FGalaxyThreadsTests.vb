@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports WindowsApplication1
 
 Public Class FGalaxyThreadsTests
@@ -28,31 +27,19 @@ Public Class FGalaxyThreadsTests
         Assert.True(WaitFor(Function() Not (f1.BackgroundWorker1.IsBusy Or f1.BackgroundWorker2.IsBusy Or f1.BackgroundWorker3.IsBusy)))
     End Sub
 
-    ' Sums the colours of the rendered square, as the single-threaded part's test does.
-    Private Function Checksum(ByVal size As Integer) As Long
-        Dim bm As Bitmap = f2.PictureBox1.Image
-        Dim sum As Long = 0
-        For y = 0 To size - 1
-            For x = 0 To size - 1
-                sum += (bm.GetPixel(x, y).ToArgb() And &HFFFFFF) * (x + 1)
-            Next
-        Next
-        Return sum
-    End Function
-
     Private Sub Press(ByVal x As Integer, ByVal y As Integer, Optional ByVal handler As String = "OnMouseDown")
-        GetType(Control).GetMethod(handler, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f2.PictureBox1, {New MouseEventArgs(MouseButtons.Left, 1, x, y, 0)})
+        Raise(f2.PictureBox1, handler, New MouseEventArgs(MouseButtons.Left, 1, x, y, 0))
     End Sub
 
     <Fact>
     Sub OneAndFourThreadsDrawEveryRowAsTheSingleThreadedPart()
         Render(100, 1)
-        Assert.Equal(2162094444049, Checksum(100))
+        Assert.Equal(2162094444049, Checksum(f2.PictureBox1.Image, 100))
         Assert.Equal(" 1", f1.TBnp.Text)
         Assert.Equal(" 99", f1.TBcmax2.Text)
         f1.TBpicture.Text = "1"
         Render(100, 4)
-        Assert.Equal(2162094444049, Checksum(100))
+        Assert.Equal(2162094444049, Checksum(f2.PictureBox1.Image, 100))
     End Sub
 
     <Fact>

@@ -19,10 +19,6 @@ Public Class FindPrimTests
         End Get
     End Property
 
-    Private Sub Click(ByVal box As TextBox)
-        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(box, {EventArgs.Empty})
-    End Sub
-
     Private Sub Primes(ByVal p As String, ByVal q As String, Optional ByVal search As String = "0")
         f1.Tpm1.Text = p
         f1.Tpm2.Text = q
@@ -73,7 +69,7 @@ Public Class FindPrimTests
         f1.Tncycli3.Text = "1"
         Dim boxes = {({f1.Tpar10, f1.Tpar20, f1.Tpar30, f1.Tpar40}), ({f1.Tpar11, f1.Tpar21, f1.Tpar31, f1.Tpar41}), ({f1.Tpar12, f1.Tpar22, f1.Tpar32, f1.Tpar42})}
         For mode = 1 To 3
-            Click(f1.Ttest)
+            Raise(f1.Ttest, "OnClick", EventArgs.Empty)
             Assert.Equal(" " & mode, f1.Ttest.Text)
             f1.ButtonStart.PerformClick()
             f1.ButtonIStart.PerformClick()
@@ -81,7 +77,7 @@ Public Class FindPrimTests
                 Assert.NotEqual("0", box.Text)
             Next
         Next
-        Click(f1.Ttest)
+        Raise(f1.Ttest, "OnClick", EventArgs.Empty)
         Assert.Equal(" 0", f1.Ttest.Text)
     End Sub
 
@@ -107,11 +103,11 @@ Public Class FindPrimTests
 
     <Fact>
     Sub SmallControlsToggleAndClamp()
-        Click(f1.TArray_Logic)
+        Raise(f1.TArray_Logic, "OnClick", EventArgs.Empty)
         Assert.Equal("1", f1.TArray_Logic.Text)
-        Click(f1.TArray_Logic)
+        Raise(f1.TArray_Logic, "OnClick", EventArgs.Empty)
         Assert.Equal("2", f1.TArray_Logic.Text)
-        Click(f1.Tfrontback)
+        Raise(f1.Tfrontback, "OnClick", EventArgs.Empty)
         Assert.Equal("1", f1.Tfrontback.Text)
         f1.Txmax.Text = "1"
         Assert.Equal("2", f1.Txmax.Text)

@@ -20,10 +20,6 @@ Public Class BigNumberTests
         Return shown
     End Function
 
-    Private Sub Click(ByVal box As TextBox)
-        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(box, {EventArgs.Empty})
-    End Sub
-
     Private Sub AssertBoth(ByVal expected As String, ByVal shown() As String)
         Assert.Equal(expected, shown(1))
         Assert.Equal(expected, shown(0))
@@ -54,7 +50,7 @@ Public Class BigNumberTests
         f.Tn3.Text = "1000000000000000000007"
         AssertBoth("500000000000000000003 1", BothModes(f.DivButton, f.Tn4, f.Tn5))
         f.TFB.Text = "0"
-        Click(f.TFB)
+        Raise(f.TFB, "OnClick", EventArgs.Empty)
         Assert.Equal("1", f.TFB.Text)
         Assert.Equal(1, frontback_test)
         f.Tn2.Text = "12345"
@@ -115,16 +111,16 @@ Public Class BigNumberTests
     Sub ModeTogglesAndPresets()
         f.Tint.Text = "1"
         f.Tdigl.Text = "5"
-        Click(f.Tint)
+        Raise(f.Tint, "OnClick", EventArgs.Empty)
         Assert.Equal("0", f.Tint.Text)
         Assert.Equal("7", f.Tdigl.Text)
-        Click(f.Tint)
+        Raise(f.Tint, "OnClick", EventArgs.Empty)
         Assert.Equal("1", f.Tint.Text)
         f.Tdigl.Text = "12"
         Assert.Equal("9", f.Tdigl.Text)
         Assert.Equal(1000000000.0, pow)
         f.Tgprimepar1.Text = "-1"
-        Click(f.Tgprimepar1)
+        Raise(f.Tgprimepar1, "OnClick", EventArgs.Empty)
         Assert.Equal("334780717 367460449 1", String.Join(" ", f.Tn6.Text, f.Tn7.Text, f.Tgprimepar1.Text))
         f.Tsqrpar1.Text = "-1"
         Assert.StartsWith("33478071698956898786", f.Tn1.Text)
