@@ -36,6 +36,23 @@ Module UI
         Return k = steps.Length
     End Function
 
+    ' A step that is done once the count has grown by more than 10 since the step first ran.
+    Function Moved(ByVal count As Func(Of Integer)) As Func(Of Boolean)
+        Dim s0 = -1
+        Return Function()
+                   If s0 < 0 Then s0 = count()
+                   Return count() > s0 + 10
+               End Function
+    End Function
+
+    ' A step that runs the action once.
+    Function Act(ByVal action As Action) As Func(Of Boolean)
+        Return Function()
+                   action()
+                   Return True
+               End Function
+    End Function
+
     ' Calls a control's protected event raiser, such as OnClick or OnMouseDown.
     Sub Raise(ByVal target As Control, ByVal raiser As String, ByVal e As EventArgs)
         GetType(Control).GetMethod(raiser, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(target, {e})

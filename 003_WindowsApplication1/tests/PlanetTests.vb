@@ -18,8 +18,7 @@ Public Class PlanetTests
     End Function
 
     Private Function Moving(ByVal f As PlanetForm) As Boolean
-        Dim s0 = Steps(f)
-        Return WaitFor(Function() Steps(f) > s0 + 10, 20)
+        Return WaitFor(UI.Moved(Function() f.pl_itercnt(1)), 20)
     End Function
 
     Private Sub HoldNow(ByVal f As PlanetForm)

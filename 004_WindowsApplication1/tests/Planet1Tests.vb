@@ -24,8 +24,7 @@ Public Class Planet1Tests
     End Function
 
     Private Function Moving(ByVal f As Planet1Form) As Boolean
-        Dim s0 = f.pl_itercnt(1)
-        Return WaitFor(Function() f.pl_itercnt(1) > s0 + 10, 20)
+        Return WaitFor(UI.Moved(Function() f.pl_itercnt(1)), 20)
     End Function
 
     Private Sub EndRun(ByVal f As Planet1Form)

@@ -16,13 +16,8 @@ Public Class PlanetPPTests
         Return f
     End Function
 
-    ' A step that waits until planet 1 has moved a few more steps.
     Private Function Moved(ByVal f As PlanetPPForm) As Func(Of Boolean)
-        Dim s0 = -1
-        Return Function()
-                   If s0 < 0 Then s0 = f.pl_itercnt(1)
-                   Return f.pl_itercnt(1) > s0 + 10
-               End Function
+        Return UI.Moved(Function() f.pl_itercnt(1))
     End Function
 
     Private Function Monitor(ByVal f As PlanetPPForm) As String
@@ -32,13 +27,6 @@ Public Class PlanetPPTests
 
     Private Function Held(ByVal f As PlanetPPForm) As Func(Of Boolean)
         Return Function() f.CancelAsyncButton.Text = "Restart"
-    End Function
-
-    Private Function Click(ByVal b As Button) As Func(Of Boolean)
-        Return Function()
-                   b.PerformClick()
-                   Return True
-               End Function
     End Function
 
     <Fact>
@@ -74,7 +62,7 @@ Public Class PlanetPPTests
     Sub HoldNowThenRestart()
         Dim f = NewForm(2)
         Dim monitored = "", heldAt = 0, still = False
-        Assert.True(RunScript(f, Moved(f), Click(f.CancelAsyncButton), Held(f),
+        Assert.True(RunScript(f, Moved(f), Act(AddressOf f.CancelAsyncButton.PerformClick), Held(f),
                               Function()
                                   monitored = Monitor(f)
                                   heldAt = f.pl_itercnt(1)
@@ -95,14 +83,14 @@ Public Class PlanetPPTests
     Sub ProcessCountChangesWhileHeld()
         Dim f = NewForm(1)
         Dim enabledWhileHeld = False
-        Assert.True(RunScript(f, Moved(f), Click(f.CancelAsyncButton), Held(f),
+        Assert.True(RunScript(f, Moved(f), Act(AddressOf f.CancelAsyncButton.PerformClick), Held(f),
                               Function()
                                   enabledWhileHeld = f.nProcT.Enabled
                                   f.nProcT.Value = 3
                                   Return True
                               End Function,
                               Function() f.np = 3 And f.ProcTpp3.Text = "3" And f.BackgroundWorker2.IsBusy,
-                              Click(f.CancelAsyncButton), Moved(f),
+                              Act(AddressOf f.CancelAsyncButton.PerformClick), Moved(f),
                               Function() Val(f.ResultLabelpp3.Text) > 0))
         Assert.True(enabledWhileHeld)
     End Sub
@@ -110,7 +98,7 @@ Public Class PlanetPPTests
     <Fact>
     Sub EndDuringAHoldClearsEverySlotAndEnablesTheCount()
         Dim f = NewForm(3)
-        Assert.True(RunScript(f, Moved(f), Click(f.CancelAsyncButton), Held(f)))
+        Assert.True(RunScript(f, Moved(f), Act(AddressOf f.CancelAsyncButton.PerformClick), Held(f)))
         Assert.True(WaitFor(Function() Not (f.BackgroundWorker1.IsBusy Or f.BackgroundWorker2.IsBusy)))
         Assert.Equal("0 0 0 0 0", Monitor(f))
         Assert.True(f.nProcT.Enabled)

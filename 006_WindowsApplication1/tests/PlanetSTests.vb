@@ -20,18 +20,7 @@ Public Class PlanetSTests
     End Function
 
     Private Function Moved(ByVal f As PlanetSForm) As Func(Of Boolean)
-        Dim s0 = -1
-        Return Function()
-                   If s0 < 0 Then s0 = f.pl_itercnt(1)
-                   Return f.pl_itercnt(1) > s0 + 10
-               End Function
-    End Function
-
-    Private Function Act(ByVal action As Action) As Func(Of Boolean)
-        Return Function()
-                   action()
-                   Return True
-               End Function
+        Return UI.Moved(Function() f.pl_itercnt(1))
     End Function
 
     <Fact>
