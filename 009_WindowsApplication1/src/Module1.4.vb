@@ -65,14 +65,14 @@ Partial Module Module1
             add_cpy(r + 1) = add_cpy(r + 1) + p
             If trc = 1 Then Print_array("Add_array p3", add_cpy, carry + 1)
         Next
-        ' Trim to the highest positive digit; if none is positive, the length stays max(lin1,
-        ' lin2).
+        ' Trim to the highest positive digit; if none is positive, the length is 1.
         For s = carry + 1 To 1 Step -1
             If add_cpy(s) > 0 Then
                 carry = s
                 Exit For
             End If
         Next s
+        If s = 0 Then carry = 1
         ' Only the top digit carries the sign.
         add_cpy(carry) = Math.Abs(add_cpy(carry)) * sgnc
         If trc = 1 Then Print_array("Add_array p3", add_cpy, carry + 1)
@@ -217,6 +217,7 @@ Partial Module Module1
                 Exit For
             End If
         Next s
+        If s = 0 Then carry = 1
         add_cpy(carry) = Math.Abs(add_cpy(carry)) * sgnc
         If trc = 1 Then Print_Int_array("Add_array p3", add_cpy, carry + 1)
 

@@ -292,6 +292,7 @@ Partial Module Module1
                 End If
                 h = Math.Abs(h)
                 k = h / pow ^ (lpp - 1)
+                If lpp = 0 Then k = h * pow
                 ' On the first pass only, lpp is moved so k lands in one digit, 1 to pow-1, and
                 ' the quotient length la follows it.
                 If (Lcd = 1) Then

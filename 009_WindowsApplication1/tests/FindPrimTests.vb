@@ -44,8 +44,10 @@ Public Class FindPrimTests
 
     <Fact>
     Sub IStartGivesTheSameResultsWithItsOwnDigitLength()
-        For Each digits In {"7", "4"}
+        For Each digits In {"7", "4", "9"}
             Primes("3001", "5003")
+            ' At xmax 7 and n digit 9 a row divides n by itself, lengths equal.
+            f1.Txmax.Text = "7"
             f1.Tdigl.Text = digits
             f1.ButtonIStart.PerformClick()
             Assert.Equal(Small, Results())
@@ -87,6 +89,17 @@ Public Class FindPrimTests
         f1.TArray_Logic.Text = "1"
         f1.ButtonStart.PerformClick()
         Assert.Equal("2021027 1009 2003 0", String.Join(" ", f1.Tnn.Text, f1.Tpm11.Text, f1.Tpm22.Text, f1.Tper.Text))
+    End Sub
+
+    <Fact>
+    Sub NextPrimesOfTwoDigitGroupsSkipComposites()
+        For Each start In {f1.ButtonStart, f1.ButtonIStart}
+            Primes("10000000", "20000000", "1")
+            f1.Tdirection.Text = "0"
+            f1.Tdigl.Text = "7"
+            start.PerformClick()
+            Assert.Equal("10000019 20000003 200000410000057", String.Join(" ", f1.Tpm1.Text, f1.Tpm2.Text, f1.Tnn.Text))
+        Next
     End Sub
 
     <Fact>
