@@ -102,6 +102,7 @@ Partial Module Module1
                 ' Turns the estimate into one digit at position lrem. With pow = 10, tmp3 = 345
                 ' and lrem = 2, tmp4 = 34.5. Because that is ≥ 10, it becomes 3.45 at position 3.
                 tmp4 = tmp3 / pow ^ (lrem - 1)
+                If lrem = 0 Then tmp4 = tmp3 * pow
 
                 If Lcd = 1 Then
                     If tmp4 >= pow Then
@@ -165,9 +166,10 @@ Partial Module Module1
         Next
 
         lrest = lout1
-        ' The combined sign goes onto the top digit of both the quotient and the remainder.
+        ' The combined sign goes onto the quotient's top digit, the dividend's sign onto the
+        ' remainder's.
         quot(lquot) = quot(lquot) * sgnx
-        rest(lrest) = rest(lrest) * sgnx
+        If absin1 < 0 Then rest(lrest) = -rest(lrest)
 
         If debug_test = 1 Then
             Print_array("Div_array " & Str(lres) & " out1 ", res, lres)
@@ -180,7 +182,7 @@ Partial Module Module1
         ' Checks the result by comparing quotient × divisor + remainder with the dividend. Any
         ' digit mismatch prints the operands and ends the application.
         If frontback_test = 1 Then
-            Mul_array(res, lres, div1, ldiv1, tmp, lcarry)
+            Mul_array(quot, lquot, div1, ldiv1, tmp, lcarry)
             If debug_test = 1 Then
                 Print_array("Div_array FBT mul" & Str(lcarry) & " p5 ", tmp, lcarry)
             End If

@@ -365,6 +365,7 @@ Partial Module Module1
                 If trial = 0 Then Exit Do
                 trial = Math.Abs(trial)
                 tmp5 = trial / pow ^ (lquot1 - 1)
+                If lquot1 = 0 Then tmp5 = trial * pow
                 '   quotient estimation algorithm from Knuth's book :-
 
                 '    Let
@@ -435,7 +436,7 @@ Partial Module Module1
         Next
         lrest = lrem
         quot(lquot) *= iSgn
-        rest(lrest) *= iSgn
+        If tmp1 < 0 Then rest(lrest) = -rest(lrest)
         If ind_Renamed = 1 Then
             Print_Int_array("Div_Int_array " & Str(tmp6) & " out1 ", i1, tmp6)
         End If
@@ -443,7 +444,7 @@ Partial Module Module1
             Print_Int_array("Div_Int_array " & Str(lrest) & " rest ", rest, lrest)
         End If
         If frontback_test = 1 Then '   backwards test   (remainder doesn't need to be checkend)
-            Mul_Int_array(i1, tmp6, div1, ldiv1, i3, pcy)
+            Mul_Int_array(quot, lquot, div1, ldiv1, i3, pcy)
             If ind_Renamed = 1 Then
                 Print_Int_array("Div_Int_array FBT mul" & Str(pcy) & " p5 ", i3, pcy)
             End If

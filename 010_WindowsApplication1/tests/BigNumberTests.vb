@@ -59,6 +59,35 @@ Public Class BigNumberTests
     End Sub
 
     <Fact>
+    Sub DivRemainderTakesTheDividendsSign()
+        f.Tdivpar1.Text = "1"
+        f.Tn2.Text = "-3"
+        f.Tn3.Text = "10"
+        AssertBoth("-3 1", BothModes(f.DivButton, f.Tn4, f.Tn5))
+    End Sub
+
+    ' A failed self-check ends the program, and with it the test run.
+    <Fact>
+    Sub SelfCheckPassesNegativeOperands()
+        f.Tdivpar1.Text = "1"
+        Raise(f.TFB, "OnClick", EventArgs.Empty)
+        f.Tn3.Text = "-86419752308641974"
+        f.Tn2.Text = "7"
+        AssertBoth("-12345678901234567 -5", BothModes(f.DivButton, f.Tn4, f.Tn5))
+        f.Tn2.Text = "-7"
+        AssertBoth("12345678901234567 -5", BothModes(f.DivButton, f.Tn4, f.Tn5))
+    End Sub
+
+    <Fact>
+    Sub DivOfEqualLengthsAtNineDigits()
+        f.Tdivpar1.Text = "1"
+        f.Tdigl.Text = "9"
+        f.Tn2.Text = "98765432109876543210"
+        f.Tn3.Text = f.Tn2.Text
+        AssertBoth("1 0", BothModes(f.DivButton, f.Tn4, f.Tn5))
+    End Sub
+
+    <Fact>
     Sub SqrRootOfTheProduct()
         f.Tsqrpar1.Text = "2"
         f.Tn1.Text = "12345"
