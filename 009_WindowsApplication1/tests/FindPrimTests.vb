@@ -96,7 +96,6 @@ Public Class FindPrimTests
         For Each start In {f1.ButtonStart, f1.ButtonIStart}
             Primes("10000000", "20000000", "1")
             f1.Tdirection.Text = "0"
-            f1.Tdigl.Text = "7"
             start.PerformClick()
             Assert.Equal("10000019 20000003 200000410000057", String.Join(" ", f1.Tpm1.Text, f1.Tpm2.Text, f1.Tnn.Text))
         Next

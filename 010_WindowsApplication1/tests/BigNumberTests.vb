@@ -25,6 +25,13 @@ Public Class BigNumberTests
         Assert.Equal(expected, shown(0))
     End Sub
 
+    ' Divides in both modes and checks the quotient and remainder shown.
+    Private Sub AssertDiv(ByVal expected As String, ByVal dividend As String, ByVal divisor As String)
+        f.Tn3.Text = dividend
+        f.Tn2.Text = divisor
+        AssertBoth(expected, BothModes(f.DivButton, f.Tn4, f.Tn5))
+    End Sub
+
     <Fact>
     Sub MulOfTheDefaults()
         f.Tmulpar1.Text = "3"
@@ -36,34 +43,25 @@ Public Class BigNumberTests
     <Fact>
     Sub DivGivesQuotientAndRemainder()
         f.Tdivpar1.Text = "2"
-        f.Tn2.Text = "12345"
-        f.Tn3.Text = "1000000007"
-        AssertBoth("81004 5627", BothModes(f.DivButton, f.Tn4, f.Tn5))
-        f.Tn3.Text = "-1000000007"
-        AssertBoth("-81004 -5627", BothModes(f.DivButton, f.Tn4, f.Tn5))
+        AssertDiv("81004 5627", "1000000007", "12345")
+        AssertDiv("-81004 -5627", "-1000000007", "12345")
     End Sub
 
     <Fact>
     Sub DivByTwoAndTheSelfCheck()
         f.Tdivpar1.Text = "2"
-        f.Tn2.Text = "2"
-        f.Tn3.Text = "1000000000000000000007"
-        AssertBoth("500000000000000000003 1", BothModes(f.DivButton, f.Tn4, f.Tn5))
+        AssertDiv("500000000000000000003 1", "1000000000000000000007", "2")
         f.TFB.Text = "0"
         Raise(f.TFB, "OnClick", EventArgs.Empty)
         Assert.Equal("1", f.TFB.Text)
         Assert.Equal(1, frontback_test)
-        f.Tn2.Text = "12345"
-        f.Tn3.Text = "1000000007"
-        AssertBoth("81004 5627", BothModes(f.DivButton, f.Tn4, f.Tn5))
+        AssertDiv("81004 5627", "1000000007", "12345")
     End Sub
 
     <Fact>
     Sub DivRemainderTakesTheDividendsSign()
         f.Tdivpar1.Text = "1"
-        f.Tn2.Text = "-3"
-        f.Tn3.Text = "10"
-        AssertBoth("-3 1", BothModes(f.DivButton, f.Tn4, f.Tn5))
+        AssertDiv("-3 1", "10", "-3")
     End Sub
 
     ' A failed self-check ends the program, and with it the test run.
@@ -71,20 +69,15 @@ Public Class BigNumberTests
     Sub SelfCheckPassesNegativeOperands()
         f.Tdivpar1.Text = "1"
         Raise(f.TFB, "OnClick", EventArgs.Empty)
-        f.Tn3.Text = "-86419752308641974"
-        f.Tn2.Text = "7"
-        AssertBoth("-12345678901234567 -5", BothModes(f.DivButton, f.Tn4, f.Tn5))
-        f.Tn2.Text = "-7"
-        AssertBoth("12345678901234567 -5", BothModes(f.DivButton, f.Tn4, f.Tn5))
+        AssertDiv("-12345678901234567 -5", "-86419752308641974", "7")
+        AssertDiv("12345678901234567 -5", "-86419752308641974", "-7")
     End Sub
 
     <Fact>
     Sub DivOfEqualLengthsAtNineDigits()
         f.Tdivpar1.Text = "1"
         f.Tdigl.Text = "9"
-        f.Tn2.Text = "98765432109876543210"
-        f.Tn3.Text = f.Tn2.Text
-        AssertBoth("1 0", BothModes(f.DivButton, f.Tn4, f.Tn5))
+        AssertDiv("1 0", "98765432109876543210", "98765432109876543210")
     End Sub
 
     <Fact>
