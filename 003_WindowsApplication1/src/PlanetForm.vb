@@ -184,9 +184,10 @@ Public Class PlanetForm
         Dim stri As String
         se = Second(Now)
         inoip = 0
-        holdrev = HoldT.Value
+        ' The controls belong to the UI thread, so their values are read through Invoke.
+        holdrev = Invoke(Function() HoldT.Value)
         holdreq = 0
-        stri = tdeltaT.Text
+        stri = Invoke(Function() tdeltaT.Text)
         ' Val reads '.' as the decimal separator regardless of culture. Zero or unreadable text
         ' falls back to 0.02.
         dt = CSng(Val(stri))
@@ -194,7 +195,7 @@ Public Class PlanetForm
             dt = 0.02F
             dtl = 0.0F
         End If
-        stri = nplT.Value
+        stri = Invoke(Function() nplT.Value)
         nplanets = Val(stri)
         ' Arrays run 0..idim, so there are at most idim planets plus body 0.
         If nplanets < 1 Then nplanets = 1
@@ -391,10 +392,11 @@ Public Class PlanetForm
 
         seccntT.Text = Str(seccnt(1))
         Dim pl As Integer
-        ' Negative entries show body 0. The text is read on every report, so the chosen body can
+        ' Negative entries show body 0, and entries above idim show body idim. The text is read on every report, so the chosen body can
         ' change during a run.
         pl = Val(pl1T.Text)
         If pl < 0 Then pl = 0
+        If pl > idim Then pl = idim
         ' Int rounds down, so -3.7 shows as -4.
         x1T.Text = Str(Int(x(pl)))
         y1T.Text = Str(Int(y(pl)))
@@ -406,6 +408,7 @@ Public Class PlanetForm
         rev1T.Text = Str(Rev(pl))
         pl = Val(pl2T.Text)
         If pl < 0 Then pl = 0
+        If pl > idim Then pl = idim
         x2T.Text = Str(Int(x(pl)))
         y2T.Text = Str(Int(y(pl)))
         r = Math.Sqrt(x(pl) * x(pl) + y(pl) * y(pl))
@@ -413,6 +416,7 @@ Public Class PlanetForm
         rev2T.Text = Str(Rev(pl))
         pl = Val(pl3T.Text)
         If pl < 0 Then pl = 0
+        If pl > idim Then pl = idim
         x3T.Text = Str(Int(x(pl)))
         y3T.Text = Str(Int(y(pl)))
         r = Math.Sqrt(x(pl) * x(pl) + y(pl) * y(pl))
@@ -420,6 +424,7 @@ Public Class PlanetForm
         rev3T.Text = Str(Rev(pl))
         pl = Val(pl4T.Text)
         If pl < 0 Then pl = 0
+        If pl > idim Then pl = idim
         x4T.Text = Str(Int(x(pl)))
         y4T.Text = Str(Int(y(pl)))
         r = Math.Sqrt(x(pl) * x(pl) + y(pl) * y(pl))

@@ -118,11 +118,12 @@ Public Class PlanetTests
     <Fact>
     Sub PickedPlanetsAreShown()
         Dim f = Start(1)
-        f.pl1T.Text = "3"
+        f.pl1T.Text = "150"
         f.pl2T.Text = "-4"
-        Assert.True(WaitFor(Function() Val(f.r1T.Text) > 1100))
-        Assert.InRange(Val(f.r1T.Text), 1199, 1201)
-        Assert.True(WaitFor(Function() f.r2T.Text = "0"))
+        f.pl3T.Text = "3"
+        Assert.True(WaitFor(Function() Val(f.r3T.Text) > 1100))
+        Assert.InRange(Val(f.r3T.Text), 1199, 1201)
+        Assert.True(WaitFor(Function() f.r1T.Text = "0" And f.r2T.Text = "0"))
         EndRun(f)
         f.Close()
     End Sub

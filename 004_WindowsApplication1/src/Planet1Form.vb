@@ -162,7 +162,7 @@ Partial Public Class Planet1Form
         If Not backgroundWorkerpp1.IsBusy Then
             ' Only worker 1 reads the Hold box, so the target orbit count is fixed when the run
             ' starts.
-            holdrev = HoldT.Text
+            holdrev = Val(HoldT.Text)
             backgroundWorkerpp1.RunWorkerAsync()
 
             rnp = 1
@@ -364,7 +364,7 @@ Partial Public Class Planet1Form
         ' Clears any hold left from an earlier run so no worker waits at the start.
         holdst = Endst
 
-        SS = tdeltaT.Text
+        SS = Invoke(Function() tdeltaT.Text)
         ' Val returns 0 for empty or non-numeric text, so such input falls back to 0.02. Only zero
         ' is replaced; other values are used as typed. ProgressChanged writes the value used back
         ' to the box.
@@ -373,7 +373,7 @@ Partial Public Class Planet1Form
             dt = 0.02
         End If
 
-        SS = nplT.Text
+        SS = Invoke(Function() nplT.Text)
         ' Planet count is held to 1 to idim (100). Arrays run 0 to idim, so body 0 plus up to 100
         ' planets fit.
         nplanets = Val(SS)
@@ -588,12 +588,13 @@ Partial Public Class Planet1Form
         Dim n As Integer
 
         ' Val gives 0 for empty or non-numeric text, which shows body 0, the central mass.
-        ' Negative numbers are raised to 0.
+        ' Negative numbers are raised to 0, and numbers above idim lowered to idim.
         n = Val(pl1T.Text)
 
         If n < Endst Then
             n = Endst
         End If
+        If n > idim Then n = idim
 
         ' Int rounds down, so -0.5 shows as -1. Str puts a leading space before non-negative
         ' numbers.
@@ -615,6 +616,7 @@ Partial Public Class Planet1Form
         If n < Endst Then
             n = Endst
         End If
+        If n > idim Then n = idim
 
         x2T.Text = Str(Int(x(n)))
         y2T.Text = Str(Int(y(n)))
@@ -630,6 +632,7 @@ Partial Public Class Planet1Form
         If n < Endst Then
             n = Endst
         End If
+        If n > idim Then n = idim
 
         x3T.Text = Str(Int(x(n)))
         y3T.Text = Str(Int(y(n)))
@@ -645,6 +648,7 @@ Partial Public Class Planet1Form
         If n < Endst Then
             n = Endst
         End If
+        If n > idim Then n = idim
 
         x4T.Text = Str(Int(x(n)))
         y4T.Text = Str(Int(y(n)))

@@ -111,6 +111,14 @@ Public Class Planet1Tests
     End Sub
 
     <Fact>
+    Sub EmptyHoldHoldsAtTheStart()
+        Dim f = NewForm(hold:="")
+        Click(f, "startAsyncButton")
+        Assert.True(WaitFor(Function() Text(f, "startAsyncButton") = "Restart"))
+        EndRun(f)
+    End Sub
+
+    <Fact>
     Sub FifthWorkerCountsRevolutions()
         ' Worker 5 moves planet 4; spinning workers get pool threads slowly, so the step is large.
         Dim f = NewForm("20", "-1", "5")
@@ -128,10 +136,12 @@ Public Class Planet1Tests
         Dim f = NewForm()
         Member(f, "pl3T").Text = "10"
         Member(f, "pl4T").Text = "-2"
+        Member(f, "pl2T").Text = "150"
         Click(f, "startAsyncButton")
         Assert.True(WaitFor(Function() Val(Text(f, "r3T")) > 1000))
         Assert.InRange(Val(Text(f, "r3T")), 1899, 1901)
         Assert.Equal("0", Text(f, "r4T"))
+        Assert.Equal("0", Text(f, "r2T"))
         EndRun(f)
     End Sub
 

@@ -301,6 +301,13 @@ ByVal e As System.EventArgs) Handles EndAsyncButton.Click
         End If
     End Sub
 
+    Private Sub PlanetPPForm_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
+        ' A run still inside the Start click cancels every process and leaves Master instead of
+        ' going on after the window is gone.
+        cancelreq = 1
+        holdreq = 0
+    End Sub
+
     Private Sub MonitorButton_Click(ByVal sender As System.Object, _
        ByVal e As System.EventArgs) Handles MonitorButton.Click
 

@@ -106,6 +106,19 @@ Public Class PlanetPPTests
         Assert.True(RunScript(f, Moved(f), Function() Val(f.ResultLabelpp2.Text) > 0))
     End Sub
 
+    ' Without its own end, the run would go on after the close until the last step cancels it.
+    <Fact>
+    Sub ClosingTheWindowEndsTheRun()
+        Dim f = NewForm(2)
+        Dim ticks = 0
+        Assert.False(UI.RunScript(f.StartAsyncButton, Sub() f.cancelreq = 1, Moved(f), Act(AddressOf f.Close),
+                                  Function()
+                                      ticks += 1
+                                      Return ticks > 50
+                                  End Function))
+        Assert.True(WaitFor(Function() Not (f.BackgroundWorker1.IsBusy Or f.BackgroundWorker2.IsBusy)))
+    End Sub
+
     <Fact>
     Sub StepCountMismatchIsShownOnEnd()
         Dim f = NewForm(1, planets:=4)

@@ -275,6 +275,13 @@ Loop1:
         End If
     End Sub
 
+    Private Sub PlanetSForm_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
+        ' A run still inside the Start click leaves Master on its next pass instead of going on
+        ' after the window is gone.
+        state(1) = CancelSt
+        holdreq = 0
+    End Sub
+
     Private Sub Display()
         Dim pln As Integer
         ' While held, the last performance figure stays shown.
@@ -284,9 +291,11 @@ Loop1:
 
         seccntT.Text = Str(seccnt(1))
 
-        ' Val of non-numeric text gives 0, which shows the central body.
+        ' Val of non-numeric text gives 0, which shows the central body. Numbers above idim show
+        ' body idim.
         pln = Val(pl1T.Text)
         If pln < 0 Then pln = 0
+        If pln > idim Then pln = idim
         ' Int floors, so -2.5 shows as -3. The distance below keeps the full Double instead.
         x1T.Text = Str(Int(x(pln)))
         y1T.Text = Str(Int(y(pln)))
@@ -298,6 +307,7 @@ Loop1:
 
         pln = Val(pl2T.Text)
         If pln < 0 Then pln = 0
+        If pln > idim Then pln = idim
         x2T.Text = Str(Int(x(pln)))
         y2T.Text = Str(Int(y(pln)))
         Dim r2 As Double = Math.Sqrt(x(pln) * x(pln) + y(pln) * y(pln))
@@ -306,6 +316,7 @@ Loop1:
 
         pln = Val(pl3T.Text)
         If pln < 0 Then pln = 0
+        If pln > idim Then pln = idim
         x3T.Text = Str(Int(x(pln)))
         y3T.Text = Str(Int(y(pln)))
         Dim r3 As Double = Math.Sqrt(x(pln) * x(pln) + y(pln) * y(pln))
@@ -314,6 +325,7 @@ Loop1:
 
         pln = Val(pl4T.Text)
         If pln < 0 Then pln = 0
+        If pln > idim Then pln = idim
         x4T.Text = Str(Int(x(pln)))
         y4T.Text = Str(Int(y(pln)))
         Dim r4 As Double = Math.Sqrt(x(pln) * x(pln) + y(pln) * y(pln))

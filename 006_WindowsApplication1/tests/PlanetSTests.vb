@@ -63,18 +63,32 @@ Public Class PlanetSTests
         f.Close()
     End Sub
 
+    ' Without its own end, the run would go on after the close until the last step cancels it.
+    <Fact>
+    Sub ClosingTheWindowEndsTheRun()
+        Dim f = NewForm()
+        Dim ticks = 0
+        Assert.False(UI.RunScript(Member(f, "startAsyncButton"), Sub() f.state(1) = 3, Moved(f), Act(AddressOf f.Close),
+                                  Function()
+                                      ticks += 1
+                                      Return ticks > 50
+                                  End Function))
+        Assert.Equal(0, f.state(1))
+    End Sub
+
     <Fact>
     Sub PickedPlanetsAreShown()
         Dim f = NewForm()
         Member(f, "pl1T").Text = "3"
         Member(f, "pl2T").Text = "-5"
+        Member(f, "pl3T").Text = "150"
         Dim r1 = 0.0, r2 = ""
         Assert.True(RunScript(f, Function() Val(Text(f, "r1T")) > 0, Act(Sub()
                                                                              r1 = Val(Text(f, "r1T"))
-                                                                             r2 = Text(f, "r2T")
+                                                                             r2 = Text(f, "r2T") & " " & Text(f, "r3T")
                                                                          End Sub)))
         Assert.InRange(r1, 1199, 1201)
-        Assert.Equal("0", r2)
+        Assert.Equal("0 0", r2)
         f.Close()
     End Sub
 

@@ -106,8 +106,8 @@ Public Class FGalaxyForm1
         swidth = My.Forms.FGalaxyForm2.PictureBox1.Width
         Me.Text = "Main Height" & Str(sheight) & " Width" & Str(swidth)
         Me.Text = "Main  stpp" & Str(stpp) & " ymax" & Str(ymax) & " ystr" & Str(ystart) & " xmax" & Str(xmax) & " picture" & Str(picture1)
-        ' The bitmap is fixed at Maxpixels square, so SetPixel throws for sizes above 2000.
-        bm = New Bitmap(Maxpixels, Maxpixels)
+        ' The bitmap is at least Maxpixels square, and larger when the picture is.
+        bm = New Bitmap(Math.Max(Maxpixels, CInt(xmax)), Math.Max(Maxpixels, CInt(ymax)))
         ampl = Val(TBamplification.Text)
         ' The zoom branch runs when the amplification was edited, or when a centre fraction xp1 is
         ' set while form 2 is in normal state.
@@ -115,6 +115,8 @@ Public Class FGalaxyForm1
 
             Me.Text = "Main Amplification" & Str(Amplification) & " Ampl" & Str(ampl) & " xp1" & Str(xp1) & " xp2" & Str(xp2)
 
+            ' View 1 is the base of every zoom, so a zoom before the first render sets it up first.
+            If picture1 = 0 Then SETSTANDARD()
             If xp1 = 0 Then
                 x5 = xend(1) - xstr(1)
                 y5 = yend(1) - ystr(1)
@@ -190,6 +192,8 @@ Public Class FGalaxyForm1
         Amplification = Int(Math.Sqrt(Amplification) + 0.5)
         TBamplification.Text = Amplification
         Call BinaryFile_Init()
+        ' A second Start while the file is written would close its stream under this render.
+        ButtonStart.Enabled = (filenm = "")
         ystrt = 0
         ycnt = ymax - 1
         stp = 1
@@ -205,8 +209,8 @@ Public Class FGalaxyForm1
         TBtime.Text = Str(0)
 
         For i = ystrt To ycnt Step stp
-            ' DoEvents lets queued clicks run here, so a second Start click re-enters Main before
-            ' this render ends.
+            ' DoEvents lets queued clicks run here, so unless a file is being written a second Start
+            ' click re-enters Main before this render ends.
             Application.DoEvents()
             testblank = 0
             TBcmax2.Text = Str(i)
@@ -255,6 +259,7 @@ Public Class FGalaxyForm1
 
         ' The stream exists only when a file name was given, hence the early exit above.
         inputfile.Close()
+        ButtonStart.Enabled = True
 
     End Sub
     Sub GETScreen()

@@ -73,6 +73,15 @@ Public Class FGalaxyTests
     End Sub
 
     <Fact>
+    Sub AmplificationBeforeTheFirstRenderZoomsFromView1()
+        f1.TBamplification.Text = "4"
+        Render(100)
+        Assert.Equal("2", f1.TBpicture.Text)
+        Assert.Equal("4", f1.TBamplification.Text)
+        Assert.InRange(CDbl(f1.xend(2) - f1.xstr(2)), 1.1499, 1.1501)
+    End Sub
+
+    <Fact>
     Sub OneClickRecentresAndAnEarlierViewComesBack()
         Render(100)
         Press(75, 25)
@@ -99,12 +108,31 @@ Public Class FGalaxyTests
     End Sub
 
     <Fact>
+    Sub PicturesAbove2000PixelsAreDrawn()
+        Render(2001)
+        Assert.Equal(2001, f2.PictureBox1.Image.Width)
+        Assert.Equal(" 2000", f1.TBcmax2.Text)
+    End Sub
+
+    <Fact>
     Sub SaveWritesA24BitBmpOfTheRender()
         Dim dir = IO.Path.Combine(IO.Path.GetTempPath(), "fgalaxy007") & IO.Path.DirectorySeparatorChar
         IO.Directory.CreateDirectory(dir)
+        Assert.True(f1.TBdirname.Bottom <= f1.ClientSize.Height And f1.TBdirname.Right <= f1.ClientSize.Width)
+        Render(101)
         f1.TBdirname.Text = dir
         f1.TBfilename.Text = "t"
+        ' A second Start once the file is open is refused.
+        Dim t As New Timer With {.Interval = 1}
+        AddHandler t.Tick, Sub()
+                               If f1.filenm = "" Then Return
+                               t.Stop()
+                               f1.ButtonStart.PerformClick()
+                           End Sub
+        t.Start()
         Render(101)
+        t.Dispose()
+        Assert.True(f1.ButtonStart.Enabled)
         Dim bytes = IO.File.ReadAllBytes(dir & "t.101.1.X-.5.Y0.BMP")
         Assert.Equal((101 * 3 + 1) * 101 + 26, bytes.Length)
         Assert.Equal(CByte(AscW("B")), bytes(0))

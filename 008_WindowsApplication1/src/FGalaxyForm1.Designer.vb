@@ -331,7 +331,7 @@ Partial Class FGalaxyForm1
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(222, 266)
+        Me.ClientSize = New System.Drawing.Size(232, 348)
         Me.Controls.Add(Me.TBtime)
         Me.Controls.Add(Me.TBcontinuous)
         Me.Controls.Add(Me.Label10)

@@ -147,6 +147,8 @@ Public Class FGalaxyForm1
         If (Amplitude <> Amplification) Or (xp1 <> 0 And xp2 = 1 And FGalaxyForm2.WindowState = FormWindowState.Normal) Then
 
             Text = "Main" & " Amplification" & Str(Amplification) & " Ampl" & Str(Amplitude) & " xp1" & Str(xp1) & " xp2" & Str(xp2) & " state" & Str(FGalaxyForm2.WindowState)
+            ' Picture 1 is the base of every zoom, so a zoom before the first Start sets it up first.
+            If picture1 = 0 Then SETSTANDARD()
             If xp1 = 0 Then
 
                 ' Half-widths are taken from picture 1, so the amplification is measured against
@@ -243,6 +245,8 @@ Public Class FGalaxyForm1
 
 
         BinaryFile_Init()
+        ' A second Start while the file is written would close its stream under this render.
+        ButtonStart.Enabled = (filenm = "")
         Dim istary As Double, iendy As Double
 
         istary = 0
@@ -379,6 +383,7 @@ getout:
         If filenm = "" Then Exit Sub
         ' inputfile is open only when a file name was given.
         inputfile.Close()
+        ButtonStart.Enabled = True
     End Sub
 
     Sub GETScreen()

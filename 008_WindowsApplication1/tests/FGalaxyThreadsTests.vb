@@ -91,6 +91,15 @@ Public Class FGalaxyThreadsTests
     End Sub
 
     <Fact>
+    Sub AmplificationBeforeTheFirstStartZoomsFromPicture1()
+        f1.TBamplification.Text = "4"
+        Render(100, 2)
+        Assert.Equal("2", f1.TBpicture.Text)
+        Assert.Equal("4", f1.TBamplification.Text)
+        Assert.InRange(CDbl(f1.xend(2) - f1.xstr(2)), 1.1499, 1.1501)
+    End Sub
+
+    <Fact>
     Sub LastViewSlotStaysInTheArrays()
         f1.TBpicture.Text = "40"
         Render(40)
@@ -101,9 +110,21 @@ Public Class FGalaxyThreadsTests
     Sub SavedBmpHoldsEveryRowWhenThreadsDoNotDivideTheSize()
         Dim dir = IO.Path.Combine(IO.Path.GetTempPath(), "fgalaxy008") & IO.Path.DirectorySeparatorChar
         IO.Directory.CreateDirectory(dir)
+        Assert.True(f1.TBdirname.Bottom <= f1.ClientSize.Height And f1.TBdirname.Right <= f1.ClientSize.Width)
+        Render(102, 4)
         f1.TBdirname.Text = dir
         f1.TBfilename.Text = "t"
+        ' A second Start once the file is open is refused.
+        Dim t As New Timer With {.Interval = 1}
+        AddHandler t.Tick, Sub()
+                               If f1.filenm = "" Then Return
+                               t.Stop()
+                               f1.ButtonStart.PerformClick()
+                           End Sub
+        t.Start()
         Render(102, 4)
+        t.Dispose()
+        Assert.True(f1.ButtonStart.Enabled)
         Dim bytes = IO.File.ReadAllBytes(dir & "t.102.1.X-.5.Y0.BMP")
         Assert.Equal((102 * 3 + 2) * 102 + 26, bytes.Length)
         Assert.Equal(bytes.Length, BitConverter.ToInt32(bytes, 2))

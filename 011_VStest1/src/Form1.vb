@@ -161,7 +161,7 @@ Public Class Form1
 
         ' Worker 1 rereads the load when it starts; workers 2 to 4 use load1 as last set by the
         ' Start or Cancel button.
-        temp = LoadT.Text
+        temp = Invoke(Function() LoadT.Text)
         ' convert to numeric
         load1 = Val(temp)
         ' if zero conversion set to 1

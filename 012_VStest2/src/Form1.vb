@@ -158,7 +158,7 @@ Public Class Form1
 
         sprev = Second(Now)
         cnthistp = 0
-        carg = loadT.Text
+        carg = Invoke(Function() loadT.Text)
         loadreq = Val(carg)
         If (loadreq = 0) Then
             loadreq = 1
@@ -189,10 +189,12 @@ Public Class Form1
                     End If
                 Else
                     If npreq < np Then
-                        ' The cancel flag goes on the highest slot before np drops. That worker
-                        ' then falls outside the release and wait checks below and exits on its
-                        ' own.
-                        state(np) = CancelSt
+                        ' The cancel flag goes on every slot above npreq before np drops. Those
+                        ' workers then fall outside the release and wait checks below and exit on
+                        ' their own.
+                        For iiter = npreq + 1 To np
+                            state(iiter) = CancelSt
+                        Next
                     End If
 
                     np = npreq

@@ -51,6 +51,21 @@ Public Class VStest2Tests
     End Sub
 
     <Fact>
+    Sub TwoCancelsInOneRoundStopBothSlots()
+        ' A long round keeps both clicks inside it.
+        f.loadT.Text = "20000"
+        For i = 1 To 3
+            f.StartAsyncButton.PerformClick()
+        Next
+        Assert.True(WaitFor(Function() f.np = 3))
+        f.CancelAsyncButton.PerformClick()
+        f.CancelAsyncButton.PerformClick()
+        Assert.True(WaitFor(Function() Not (f.BackgroundWorkerpp2.IsBusy Or f.BackgroundWorkerpp3.IsBusy), 10))
+        Assert.Equal(1, f.np)
+        CancelAll()
+    End Sub
+
+    <Fact>
     Sub MonitorShowsTheSlotStates()
         Assert.Equal("0 0 0 0 0", Monitor())
         For i = 1 To 3
