@@ -75,9 +75,9 @@ Partial Module Module1
                         Call Array_Int_Asci(y2, m, Log)
                         If y = 1 Then
                         End If
-                        ' Only y2(1) is tested. On zero, x1 becomes the result in res and lres,
+                        ' A zero y2 has length 1. On zero, x1 becomes the result in res and lres,
                         ' and ierr stays 0.
-                        If y2(1) = 0 Then
+                        If y2(1) = 0 And m = 1 Then
                             For item = 1 To l
                                 res(item) = x1(item)
                             Next item
@@ -328,12 +328,12 @@ Partial Module Module1
                 a = a + 1
                 ' Multiply x1 by 2 with carry
                 j1 = 0
-                ' Doubling in base pow with carry: a digit above pow after doubling has pow
+                ' Doubling in base pow with carry: a digit of pow or more after doubling has pow
                 ' subtracted and passes 1 to the next digit.
                 For LTk = 1 To LTi
                     x1(LTk) = j1 + x1(LTk) * 2
                     j1 = 0
-                    If x1(LTk) > pow Then
+                    If x1(LTk) >= pow Then
                         x1(LTk) = x1(LTk) - pow
                         j1 = 1
                     End If
@@ -372,7 +372,7 @@ Partial Module Module1
                         For LTk = 1 To LTi
                             x1(LTk) = j1 + x1(LTk) * 2
                             j1 = 0
-                            If x1(LTk) > pow Then
+                            If x1(LTk) >= pow Then
                                 x1(LTk) = x1(LTk) - pow
                                 j1 = 1
                             End If

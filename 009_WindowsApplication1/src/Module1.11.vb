@@ -53,7 +53,7 @@ Partial Module Module1
                     ' 400, and passes 1 to the next limb.
                     r1(i) = dw1 + r1(i) * 2
                     dw1 = 0
-                    If r1(i) > pow Then r1(i) = r1(i) - pow : dw1 = 1
+                    If r1(i) >= pow Then r1(i) = r1(i) - pow : dw1 = 1
 
                 Next
                 ' A carry out of the top limb adds a new limb holding 1.
@@ -87,7 +87,7 @@ Partial Module Module1
                         For i = 1 To nm1
                             r1(i) = dw1 + r1(i) * 2
                             dw1 = 0
-                            If r1(i) > pow Then r1(i) = r1(i) - pow : dw1 = 1
+                            If r1(i) >= pow Then r1(i) = r1(i) - pow : dw1 = 1
 
                         Next
                         If dw1 = 1 Then nm1 = nm1 + 1 : r1(nm1) = 1
@@ -191,7 +191,7 @@ Partial Module Module1
                 For i = 1 To nm1
                     r1(i) = dw1 + r1(i) * 2
                     dw1 = 0
-                    If r1(i) > pow Then r1(i) = r1(i) - pow : dw1 = 1
+                    If r1(i) >= pow Then r1(i) = r1(i) - pow : dw1 = 1
 
                 Next
                 If dw1 = 1 Then nm1 = nm1 + 1 : r1(nm1) = 1
@@ -220,7 +220,7 @@ Partial Module Module1
                         For i = 1 To nm1
                             r1(i) = dw1 + r1(i) * 2
                             dw1 = 0
-                            If r1(i) > pow Then r1(i) = r1(i) - pow : dw1 = 1
+                            If r1(i) >= pow Then r1(i) = r1(i) - pow : dw1 = 1
 
                         Next
                         If dw1 = 1 Then nm1 = nm1 + 1 : r1(nm1) = 1

@@ -184,7 +184,7 @@ Partial Module Module1
             If r6 = 1 Then Print_array("Modular_exp_array " & Str(lc) & " result ", result, lresult)
             If r6 = 1 Then Print_array("Modular_exp_array " & Str(lc) & " expp3 ", expp1, expp2t)
             lc = lc + 1
-        Loop While (expp1(1) <> 0)
+        Loop While (expp1(1) <> 0 Or expp2t > 1)
         If r6 = 1 Then Print_array("Modular_exp_array " & Str(lc) & " result ", result, lresult)
         If r6 = 1 Then Print_array("Modular_exp_array " & Str(lc) & " n ", n33, ln3)
 
@@ -273,7 +273,7 @@ Partial Module Module1
             If r6 = 1 Then Print_Int_array("Modular_exp_Int_array " & Str(lc) & " result ", result, lresult)
             If r6 = 1 Then Print_Int_array("Modular_exp_Int_array " & Str(lc) & " expp3 ", expp1, expp2t)
             lc = lc + 1
-        Loop While (expp1(1) <> 0&)
+        Loop While (expp1(1) <> 0& Or expp2t > 1)
         If r6 = 1 Then Print_Int_array("Modular_exp_Int_array " & Str(lc) & " result ", result, lresult)
         If r6 = 1 Then Print_Int_array("Modular_exp_Int_array " & Str(lc) & " n ", n33, ln3)
 

@@ -94,7 +94,7 @@ Partial Module Module1
 
 
 
-        Loop While expp1(1) <> 0
+        Loop While expp1(1) <> 0 Or lexpp > 1
         If mask = 1 Then
             Print_array("Modular_exp_array " + Str(lc) + " result ", result, lresult)
         End If
@@ -211,7 +211,7 @@ Partial Module Module1
             lc = lc + 1
 
 
-        Loop While expp1(1) <> 0
+        Loop While expp1(1) <> 0 Or lexpp > 1
         If mask = 1 Then
             Print_Int_array("Modular_2_exp_Int_array " + Str(lc) + " result ", result, lresult)
         End If
@@ -354,7 +354,7 @@ Partial Module Module1
 
         End If
         If ain2 < 0 Then
-            in2(lin2) = -in2(lin2)
+            in2(lin2) = Math.Abs(in2(lin2))
             lorig = lorig * -1
 
         End If

@@ -29,7 +29,7 @@ Partial Module Module1
             k3 = -1
         End If
         If sgp2 < 0 Then
-            p2(lp2) = -p2(lp2)
+            p2(lp2) = Math.Abs(p2(lp2))
             k3 = k3 * -1
         End If
         If debug = 1 Then Print_array("Mul p1", p1, lp1)
@@ -124,7 +124,7 @@ Partial Module Module1
             k3 = -1
         End If
         If sgp2 < 0 Then
-            p2(lp2) = -p2(lp2)
+            p2(lp2) = Math.Abs(p2(lp2))
             k3 = k3 * -1
         End If
         If debug = 1 Then Print_Int_array("Mul p1", p1, lp1)
@@ -211,7 +211,7 @@ Partial Module Module1
             k3 = -1
         End If
         If sgn2 < 0 Then
-            in2(lin2) = -in2(lin2)
+            in2(lin2) = Math.Abs(in2(lin2))
             k3 = k3 * -1
         End If
         If debug = 1 Then Print_Int_array("Mul_IInt_array in1", in1, lin1)
@@ -292,7 +292,7 @@ Partial Module Module1
             k3 = -1
         End If
         If sgn2 < 0 Then
-            p2(lp2) = -p2(lp2)
+            p2(lp2) = Math.Abs(p2(lp2))
             k3 = k3 * -1
         End If
         If debug = 1 Then Print_Int_array("Mul_Int_array p1", p1, lp1)

@@ -65,13 +65,13 @@ Partial Module Module1
                 t1 = pin(lin) * pow ^ (lin - 1) + pin(lin - 1) * pow ^ (lin - 2) + pin(lin - 2) * pow ^ (lin - 3)
             End If
 
-            ' A zero estimate returns a zero remainder at once; out2 and lout2 are not written on
-            ' this path.
+            ' A zero estimate returns a zero root and remainder at once.
             If t1 = 0 Then      '  work around for FP sqrt Int64 bug
                 rem2(1) = 0
                 Lrem = 1
                 prest(1) = 0
                 lrest = 1
+                out2(1) = 0 : lout2 = 1
                 Exit Sub
             End If
 
@@ -243,6 +243,7 @@ Partial Module Module1
                 Lrem = 1
                 prest(1) = 0
                 lrest = 1
+                out2(1) = 0 : lout2 = 1
                 Exit Sub
             End If
 

@@ -116,7 +116,7 @@ Partial Module Module1
         ' Too large for the mask: the integer width grows to the digit count and decimals shrink.
         ' 123456 with "####.##" gives 6 and 0.
         If inx > tens Then
-            dmask = (Int(Math.Log(inx) / Math.Log(10)) + 1)
+            dmask = (Int(Math.Log10(inx)) + 1)
             nmask = (ls - dmask - 1)
             If bug = 1 Then
             End If
@@ -128,13 +128,16 @@ Partial Module Module1
             schar = Str(Int(aa1))
             saves -= (Int(aa1) * 1.0E+10)
             Dim ss As String
-            ss = LTrim(Str(Int(saves)))
+            ss = Format(Int(saves), "0000000000")
             schar += ss
+            idn = Len(schar)
             If bug = 1 Then
             End If
         Else
             ' Str keeps a leading space for positives, and that space counts in idn.
-            schar = Str(Int(saves))
+            ' Fix drops the decimals toward zero, so -1.5 keeps -1 and the fraction below is .5.
+            schar = Str(Fix(saves))
+            If saves < 0 And saves > -1 Then schar = "-0"
             idn = Len(schar)
             If bug = 1 Then
             End If
@@ -147,12 +150,13 @@ Partial Module Module1
         End If
 
         If nmask > 0 Then
-            saves -= (Int(saves))
+            saves = Math.Abs(saves - Fix(saves))
             tens = (10 ^ nmask)
             saves *= (tens)
             ' Decimals are truncated, not rounded, and left-padded with zeros. 0.05 at two places
-            ' gives "05".
-            restfpt = Int(saves)
+            ' gives "05". The small lift keeps a product such as 0.29 * 100 = 28.999999999999996
+            ' at 29.
+            restfpt = Int(saves + 0.000000001)
 
             p = Len(restfpt)
             If p < nmask Then

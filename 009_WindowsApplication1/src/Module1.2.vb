@@ -126,9 +126,8 @@ Partial Module Module1
         Geta_mod2_array_test = 0
         Form1.LTestMesg.Text = ""
         rk = Val(Form1.Ttest.Text)
-        ' Unlike Val, this implicit conversion under Option Strict Off raises an exception for
-        ' text that is not a number.
-        fake1 = Form1.Tncycli1.Text
+        ' Val reads empty or non-numeric text as 0.
+        fake1 = Val(Form1.Tncycli1.Text)
 
         Form1.LTestMesg.Text = ""
 
@@ -183,15 +182,17 @@ Partial Module Module1
         d1 = 0
         par2 = 0
 
-        ik = Val(Form1.Tpm1.Text)
         ' Makes the starting values odd, for example 10 becomes 11. Values that are already odd
-        ' are left unchanged.
-        If ik Mod 2 = 0 Then
-            Form1.Tpm1.Text = Str(ik + 1)
-        End If
-        ik = Val(Form1.Tpm2.Text)
-        If ik Mod 2 = 0 Then
-            Form1.Tpm2.Text = ik + 1
+        ' are left unchanged. op = 2 does this on the exact digit arrays below.
+        If op < 2 Then
+            ik = Val(Form1.Tpm1.Text)
+            If ik Mod 2 = 0 Then
+                Form1.Tpm1.Text = Str(ik + 1)
+            End If
+            ik = Val(Form1.Tpm2.Text)
+            If ik Mod 2 = 0 Then
+                Form1.Tpm2.Text = ik + 1
+            End If
         End If
 
 
@@ -426,9 +427,9 @@ Partial Module Module1
                                 End If
 
                                 If nn > 0 Then
-                                    ' Any other positive nn leaves the Sub at once. This skips
-                                    ' asdasd, so the Start button is not shown again.
-                                    Exit Sub
+                                    ' Any other positive nn ends the run; asdasd shows the Start
+                                    ' button again.
+                                    GoTo asdasd
                                 End If
 
                                 Array_Asci(hh1, rg1, strrsd)
@@ -591,7 +592,7 @@ Partial Module Module1
                             End If
 
                             If nn > 0 Then
-                                Exit Sub
+                                GoTo asdasd
                             End If
                             Array_Asci(ckq, rckq, strkp)
                             If j1 = 1 Then

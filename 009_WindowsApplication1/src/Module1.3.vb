@@ -43,8 +43,7 @@ Partial Module Module1
         GCD_Int_array_test = 0 : GCD_Int_array_test2 = 0 : Geta_mod2_Int_array_test = 0
         Form1.LTestMesg.Text = ""
         test = Val(Form1.Ttest.Text)
-        ' Without Val, the implicit conversion throws on text that is not a number.
-        loop_time = Form1.Tncycli1.Text
+        loop_time = Val(Form1.Tncycli1.Text)
         Form1.LTestMesg.Text = ""
 
         Form1.Tpm11.Text = "0" : Form1.Tpm22.Text = "0"
@@ -79,17 +78,19 @@ Partial Module Module1
         index_max = 10 : k_start = 0
         frontback = 0 : pow_break = 0
 
-        pm1 = Val(Form1.Tpm1.Text)
-        ' A nonzero remainder converts to True, so only an even value is changed. The text is
-        ' bumped so the array parse below starts from an odd number.
-        If (pm1 Mod 2) Then 'pm1 is odd number
-        Else
-            Form1.Tpm1.Text = Str(pm1 + 1)
-        End If
-        pm2 = Val(Form1.Tpm2.Text)
-        If (pm2 Mod 2) Then 'pm2 is odd number
-        Else
-            Form1.Tpm2.Text = pm2 + 1
+        ' A nonzero remainder converts to True, so only an even value is changed. The array logic
+        ' does this on the exact parsed arrays below.
+        If n_array_logic <> 2 Then
+            pm1 = Val(Form1.Tpm1.Text)
+            If (pm1 Mod 2) Then 'pm1 is odd number
+            Else
+                Form1.Tpm1.Text = Str(pm1 + 1)
+            End If
+            pm2 = Val(Form1.Tpm2.Text)
+            If (pm2 Mod 2) Then 'pm2 is odd number
+            Else
+                Form1.Tpm2.Text = pm2 + 1
+            End If
         End If
 
         If n_array_logic = 2 Then
@@ -235,7 +236,7 @@ Partial Module Module1
 
                             If loopc = -1 Then
                                 Geta_mod2_Int_Array(dmod, dmod_length, r1, r1_length, pn, mp_length, h)
-                                If h > 0 Then Exit Sub
+                                If h > 0 Then GoTo skip_logic
                                 Array_Int_Asci(r1, r1_length, r2_asci)
                                 If loopc = 1 Then
                                 End If
@@ -254,7 +255,7 @@ Partial Module Module1
                                 GoTo skip_logic
                             End If
 
-                            If h > 0 Then Exit Sub
+                            If h > 0 Then GoTo skip_logic
                             Array_Int_Asci(r1, r1_length, r2_asci)
                             If loopc = 1 Then
                             End If
@@ -370,7 +371,7 @@ Partial Module Module1
                                 End If
                             End If
 
-                            If h > 0 Then Exit Sub
+                            If h > 0 Then GoTo skip_logic
                             Array_Int_Asci(dda, dda_length, y1)
 
                             If loopc = 1 Then

@@ -144,9 +144,10 @@ Partial Module Module1
             If trc = 1 Then Print_Int_array("Add_C_Int_array p3", add_cpy, carry + 1)
         Next
 
-        ' Only the last column's carry can lengthen the result, by one digit; leading zeros are
-        ' not trimmed here.
+        ' Only the last column's carry can lengthen the result, by one digit; a borrow can empty
+        ' the top digit, which is then trimmed.
         If tmp2 > 0 Then carry = carry + 1
+        If carry > 1 And add_cpy(carry) = 0 Then carry = carry - 1
         add_cpy(carry) = Math.Abs(add_cpy(carry)) * sgnc
         If trc = 1 Then Print_Int_array("Add_C_Int_array p3", add_cpy, carry + 1)
 

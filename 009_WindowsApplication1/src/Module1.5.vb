@@ -268,7 +268,7 @@ Partial Module Module1
         ' ln5 is the count of integer digits, e.g. 1234567 gives Int(6.09+1)=7. The lin1 set here
         ' is replaced by Asci_Int_array.
         If lead >= 1 Then
-            ln5 = Int(Math.Log(lead * 1) / Math.Log(10) + 1)
+            ln5 = Int(Math.Log10(lead) + 1)
             lin1 = Int(ln5 / digl + 1)
 
         Else '0<lead<1
@@ -364,7 +364,7 @@ Partial Module Module1
         End If
 
         If tempin >= 1 Then
-            ln5 = Int(Math.Log(tempin) / Math.Log(10) + 1)
+            ln5 = Int(Math.Log10(tempin) + 1)
             lin1 = Int(ln5 / digl + 1 / 2)
         Else ' 0 > tempin < 1
             lin1 = 1

@@ -114,6 +114,12 @@ Partial Module Module1
 
                 d2tabs = Math.Abs(tdiv1)
             Loop Until (d2tabs < 1 Or d1 = 0)
+            ' A digit lifted past its true value leaves the remainder negative; one step back
+            ' corrects both.
+            If in2(L1) < 0 Then
+                Sub_array(q, L2, one, lone, q, L2)
+                Add_array(in2, L1, div1, ldiv1, in2, L1)
+            End If
         End If
 
         in1(lin1) = sign_in1
@@ -127,9 +133,9 @@ Partial Module Module1
             rest(i2) = in2(i2)
         Next
         lrest = L1
-        ' The quotient and the remainder both take the combined sign of the inputs.
+        ' The quotient takes the combined sign of the inputs, the remainder the dividend's.
         quot(lquot) = quot(lquot) * sign
-        rest(lrest) = rest(lrest) * sign
+        If sign_in1 < 0 Then rest(lrest) = -rest(lrest)
 
         If (L = 1) Then
             Print_array("Div_array " + Str(L2) + " out1 ", q, L2)
@@ -142,7 +148,7 @@ Partial Module Module1
         If (frontback_test = 1) Then ' For now use 1 for FBT and 4 when not used 
             ' Checks quotient*divisor+remainder against the dividend digit by digit. Any mismatch
             ' ends the whole program.
-            Mul_array(q, L2, div1, ldiv1, p5, lp5)
+            Mul_array(quot, lquot, div1, ldiv1, p5, lp5)
             If (L = 1) Then
                 Print_array("Div_array FBT mul" + Str(lp5) + " p5 ", p5, lp5)
             End If

@@ -140,7 +140,6 @@ Partial Module Module1
                     ' upper digit loses one.
                     If lpp > 1 Then
                         [rem](lpp - 1) = pow - Int(a)
-                        [rem](lpp) = [rem](lpp) - 1
                     End If
                     [rem](lpp) = [rem](lpp) - Int(k) - 1
                 End If
@@ -166,7 +165,7 @@ Partial Module Module1
 
                 Sub_array(p1, ln, p5, s1, p6, lp6)
                 count = count + 1
-            Loop Until p6(lp6) > 0 Or count = 4
+            Loop Until p6(lp6) >= 0 Or count = 4
         End If
         If (neg = 1) Then
             Print_array("Div_array " + Str(la) + " out1 ", [rem], la)
@@ -338,6 +337,12 @@ Partial Module Module1
                 lpp = lpp - 1
 
             Loop Until Math.Abs(h) < 1 Or lpp = 0
+            ' A digit lifted past its true value leaves the remainder negative; one step back
+            ' corrects both.
+            If p1(ln) < 0 Then
+                Sub_Int_array([rem], la, ione, lone, [rem], la)
+                Add_Int_array(p1, ln, div1, ldiv1, p1, ln)
+            End If
         End If
 
         in1(lin1) = ai
@@ -350,9 +355,9 @@ Partial Module Module1
             rest(j) = p1(j)
         Next
         lrest = (ln)
-        ' Quotient and remainder both take the product of the two input signs.
+        ' The quotient takes the product of the two input signs, the remainder the dividend's.
         quot(lquot) = quot(lquot) * neg1
-        rest(lrest) = rest(lrest) * neg1
+        If ai < 0 Then rest(lrest) = -rest(lrest)
 
         If (neg = 1) Then
             Print_Int_array("Div_Int_array " + Str((la)) + " out1 ", [rem], la)
@@ -364,7 +369,7 @@ Partial Module Module1
         ' Self-check: quotient times divisor plus remainder must equal in1 digit for digit, or the
         ' program stops.
         If frontback_test = 1 Then
-            Mul_Int_array([rem], la, div1, ldiv1, p5, s1)
+            Mul_Int_array(quot, lquot, div1, ldiv1, p5, s1)
 
             If (neg = 1) Then
                 Print_Int_array("Div_Int_array FBT mul" + Str(s1) + " p5 ", p5, s1)

@@ -65,8 +65,7 @@ Partial Module Module1
                 Return
             End If
         End If
-        ' A dividend shorter than the divisor is copied to the remainder, and the routine returns
-        ' before quot and lquot are written.
+        ' A dividend shorter than the divisor is copied to the remainder, and the quotient is 0.
         If (llast < ldiv1) Then
             For i = 1 To llast
                 rest(i) = in2(i)
@@ -74,6 +73,7 @@ Partial Module Module1
             lrest = llast
             out1(1) = 0
             n = 1
+            quot(1) = 0 : lquot = 1
             Return
         End If
         ' The quotient is first estimated in floating point from the top digits of dividend and
@@ -166,7 +166,6 @@ Partial Module Module1
                 Else
                     If (m > 1) Then
                         out1(m - 1) = pow - Int(m2)
-                        out1(m) = out1(m) - 1
                     End If
                     out1(m) = out1(m) - Int(q3) - 1
                 End If
@@ -198,7 +197,7 @@ Partial Module Module1
             If (stest = 4) Then
                 ktest = 1
             End If
-            If (rest(lrest) > 0 Or stest = 30) Then
+            If (rest(lrest) >= 0 Or stest = 30) Then
             Else
                 GoTo 101
             End If
@@ -398,6 +397,8 @@ Partial Module Module1
 
         m = Sqrt(n)
         m = Int(m)
+        ' A perfect square is tried at its own root first.
+        If m * m = n Then m = m - 1
         lc = 0
         Do
             m = m + 1

@@ -1,5 +1,6 @@
 Imports WindowsApplication1
 
+<Collection("Module1")>
 Public Class FindPrimTests
 
     Private ReadOnly f1 As Form1
@@ -36,6 +37,7 @@ Public Class FindPrimTests
     Sub StartFindsThePeriodAndTheFactors()
         Primes("3001", "5003")
         f1.Tdigl.Text = "4"
+        f1.Tncycli1.Text = ""
         f1.ButtonStart.PerformClick()
         Assert.Equal(Small, Results())
         Assert.Equal("7", f1.Tdigl.Text)
@@ -49,6 +51,7 @@ Public Class FindPrimTests
             ' At xmax 7 and n digit 9 a row divides n by itself, lengths equal.
             f1.Txmax.Text = "7"
             f1.Tdigl.Text = digits
+            f1.Tncycli1.Text = ""
             f1.ButtonIStart.PerformClick()
             Assert.Equal(Small, Results())
             Assert.Equal(10 ^ Val(digits), pow)
@@ -98,6 +101,16 @@ Public Class FindPrimTests
             f1.Tdirection.Text = "0"
             start.PerformClick()
             Assert.Equal("10000019 20000003 200000410000057", String.Join(" ", f1.Tpm1.Text, f1.Tpm2.Text, f1.Tnn.Text))
+        Next
+    End Sub
+
+    <Fact>
+    Sub EvenFactorsOfManyDigitsAreMadeOddExactly()
+        For Each start In {f1.ButtonStart, f1.ButtonIStart}
+            Primes("123456789012345678901234", "1000")
+            f1.Tdirection.Text = "0"
+            start.PerformClick()
+            Assert.Equal("123456789012345678901235 1001 123580245801358024580136235", String.Join(" ", f1.Tpm1.Text, f1.Tpm2.Text, f1.Tnn.Text))
         Next
     End Sub
 

@@ -1,0 +1,119 @@
+Imports WindowsApplication1
+
+' The digit-array routines that Start and IStart rest on, in both their Long and Object forms. They
+' share Module1's globals with FindPrimTests, so the two classes do not run at the same time.
+<Collection("Module1")>
+Public Class ArrayMathTests
+
+    Public Sub New()
+        Dim forms = Global.WindowsApplication1.My.MyProject.Forms
+        forms.Form1 = Nothing
+        forms.Form1.Show()
+        forms.Form1.Tdigl.Text = "3"
+    End Sub
+
+    Private Function L(ByVal s As String, Optional ByRef length As Integer = 0) As Long()
+        Dim a(100) As Long, e As Integer
+        Asci_Int_array(s, 0, a, length, e)
+        Return a
+    End Function
+
+    Private Function O(ByVal s As String, Optional ByRef length As Object = 0) As Object()
+        Dim a(100) As Object, e As Object = 0
+        For i = 0 To 100 : a(i) = 0 : Next
+        Asci_array(s, 0, a, length, e)
+        Return a
+    End Function
+
+    Private Function S(ByVal a() As Long, ByVal length As Integer) As String
+        Dim t = ""
+        Array_Int_Asci(a, length, t)
+        Return t.Trim()
+    End Function
+
+    Private Function S(ByVal a() As Object, ByVal length As Object) As String
+        Dim t As Object = ""
+        Array_Asci(a, length, t)
+        Return CStr(t).Trim()
+    End Function
+
+    <Fact>
+    Sub DivisionKeepsTheDividendsSignAndTakesBackAnOvershoot()
+        frontback_test = 1
+        For Each c In {({"10", "-3", "-3 1"}), ({"-10", "3", "-3 -1"}), ({"99999999", "10000", "9999 9999"}), ({"79174447866765", "371800", "212949025 371765"})}
+            Dim la, lb, lq, lr As Integer
+            Dim a = L(c(0), la), b = L(c(1), lb), q(100) As Long, r(100) As Long
+            Div_int_array(a, la, b, lb, q, lq, r, lr)
+            Assert.Equal(c(2), S(q, lq) & " " & S(r, lr))
+            Dim ma As Object = 0, mb As Object = 0, mq As Object = 0, mr As Object = 0
+            Dim oa = O(c(0), ma), ob = O(c(1), mb), oq(100) As Object, orr(100) As Object
+            Div_array(oa, ma, ob, mb, oq, mq, orr, mr)
+            Assert.Equal(c(2), S(oq, mq) & " " & S(orr, mr))
+        Next
+        frontback_test = 1
+    End Sub
+
+    ' 2000 halves to 1000, whose low limb is 0 at n digit 3.
+    <Fact>
+    Sub PowersWithAZeroLowExponentLimbAndSquaresOfNegatives()
+        Dim lb, le, ln, lr, lc, h As Integer
+        Dim b = L("3", lb), ex = L("2000", le), n = L("1000003", ln), r(100) As Long
+        Modular_exp_Int_array(b, lb, ex, le, n, ln, r, lr, lc, h)
+        Assert.Equal("566576", S(r, lr))
+        Modular_2_exp_Int_array(ex, le, n, ln, r, lr, lc, h)
+        Assert.Equal("555042", S(r, lr))
+        Dim mb As Object = 0, mex As Object = 0, mn As Object = 0, mr As Object = 0, mc As Object = 0, mh As Object = 0
+        Dim ob = O("3", mb), oex = O("2000", mex), onn = O("1000003", mn), orr(100) As Object
+        Modular_exp_array(ob, mb, oex, mex, onn, mn, orr, mr, mc, mh)
+        Assert.Equal("566576", S(orr, mr))
+        Modular_2_exp_array(oex, mex, onn, mn, orr, mr, mc, mh)
+        Assert.Equal("555042", S(orr, mr))
+        Dim lm As Integer, m = L("-1234567", lm), p(100) As Long, lp As Integer
+        Mul_Int_array(m, lm, m, lm, p, lp)
+        Assert.Equal("1524155677489", S(p, lp))
+        Dim om As Object = 0, omm = O("-1234567", om), op(100) As Object, olp As Object = 0
+        Mul_array(omm, om, omm, om, op, olp)
+        Assert.Equal("1524155677489", S(op, olp))
+    End Sub
+
+    ' Doubling meets limbs of 500, half the base, on the way to 2^5000.
+    <Fact>
+    Sub ExponentSearchCarriesALimbOfHalfTheBase()
+        amax = 10000
+        Dim lx, ln, la, h As Integer
+        Dim x = L("91278", lx), n = L("1000003", ln), a(100) As Long
+        Geta_mod2_Int_Array_Simple(x, lx, a, la, n, ln, h)
+        Assert.Equal(5000, a(1))
+        a(1) = 0
+        Geta_mod2_Int_Array(x, lx, a, la, n, ln, h)
+        Assert.Equal(5000, a(1))
+    End Sub
+
+    <Fact>
+    Sub RootOfZeroIsZero()
+        Dim lz, lr, lrest As Integer
+        Dim z = L("0", lz), r = L("777", lr), rest(100) As Long
+        Sqr_Int_array(z, lz, r, lr, rest, lrest)
+        Assert.Equal("0", S(r, lr))
+    End Sub
+
+    <Fact>
+    Sub ConversionsAndFormatting()
+        Dim a(100) As Long, la As Integer
+        Convert_FP_Int_Array(1000.0, a, la)
+        Assert.Equal("1000", S(a, la))
+        Dim oa(100) As Object, ola As Object = 0
+        Convert_FP_Array(1000.0, oa, ola)
+        Assert.Equal("1000", S(oa, ola))
+        a = L("-1000", la)
+        Add_C_Int_array(a, la, 1, a, la)
+        Assert.Equal("-999", S(a, la))
+        Dim t = ""
+        USINGX(12345678900123.0, "####", t)
+        Assert.Equal(" 12345678900123", t)
+        USINGX(-1.5, "##.##", t)
+        Assert.Equal("-1.50", t)
+        USINGX(0.29, "#.##", t)
+        Assert.Equal(" 0.29", t)
+    End Sub
+End Class
