@@ -178,6 +178,12 @@ Partial Module Module1
         Mul_Int_array(rem1, lr1, rem1, lr1, p5, lp5)
         If flag = 1 Then Print_Int_array("Sqr_Int_array " + Str(Lcs) + " p5 ", p5, lp5)
         Sub_Int_array(pin, lin, p5, lp5, prest, lrest)
+        ' Passes that end on the larger of two alternating values leave the root one too large.
+        If prest(lrest) < 0 Then
+            Sub_Int_array(rem1, lr1, ione, lone, rem1, lr1)
+            Mul_Int_array(rem1, lr1, rem1, lr1, p5, lp5)
+            Sub_Int_array(pin, lin, p5, lp5, prest, lrest)
+        End If
         If flag = 1 Then Print_Int_array("Sqr_Int_array " + Str(Lcs) + " prest", prest, lrest)
         For i = 0 To lr1
             out2(i) = rem1(i)

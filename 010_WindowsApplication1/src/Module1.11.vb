@@ -193,7 +193,7 @@ Partial Module Module1
         ' decimals so the total stays lex. Example mask "###.##", inx 12345.678: leftp 5, rigp 0.
         If inx > y2 Then
 
-            leftp = Int(Math.Log(inx) / Math.Log(10)) + 1
+            leftp = Int(Math.Log10(inx)) + 1
             rigp = lex - leftp - 1
             If xm = 1 Then
             End If
@@ -205,12 +205,15 @@ Partial Module Module1
             xx = y / 10000000000.0#
             sn = Str(Int(xx))
             y = y - (Int(xx)) * 10000000000.0#
-            snx = LTrim(Str(Int(y)))
+            snx = Format(Int(y), "0000000000")
             sn = sn + snx
+            xn = Len(sn)
             If xm = 1 Then
             End If
         Else
-            sn = Str(Int(y))
+            ' Fix drops the decimals toward zero, so -1.5 keeps -1 and the fraction below is .5.
+            sn = Str(Fix(y))
+            If y < 0 And y > -1 Then sn = "-0"
 
             xn = Len(sn)
             If xm = 1 Then
@@ -224,10 +227,11 @@ Partial Module Module1
         ' Example mask "#.####", inx 0.0625: the fraction times 10^4 is 625, zero-padded to
         ' "0625", out " 0.0625". The output always uses "." even when the mask has ",".
         If (rigp > 0) Then
-            y = y - (Int(y))
+            y = Math.Abs(y - Fix(y))
             y2 = 10 ^ rigp
             y = y * y2
-            snx = Int(y)
+            ' The small lift keeps a product such as 0.29 * 100 = 28.999999999999996 at 29.
+            snx = Int(y + 0.000000001)
             leftf = Len(snx)
             If leftf < rigp Then
                 If xm = 1 Then

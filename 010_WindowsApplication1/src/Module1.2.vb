@@ -394,7 +394,7 @@ Partial Module Module1
         ' Values below 1, zero included, become a single zero group, so any fraction is dropped.
         If tempin2 >= 1 Then
             'real length of number for 1.0d0 will be 1 with 10.0d0 will be 2.....
-            lchar = Int(Math.Log(tempin2 * 1.0) / Math.Log(10.0) + 1.0)
+            lchar = Int(Math.Log10(tempin2) + 1.0)
             'find the length of to C array, 15 digit per element. for tempin2 = 0.0d0 always will be lin=1, array filled with zero's 
             lin1 = Int(lchar / digl + 1.0)
         Else
@@ -488,7 +488,7 @@ out:
         End If
         If tempin >= 1.0 Then
             'real length of number for 1.0d0 will be 1 with 10.0d0 will be 2.....
-            lchar = Int(Math.Log(tempin) / Math.Log(10.0) + 1.0)
+            lchar = Int(Math.Log10(tempin) + 1.0)
             'find the length of to C array, 15 digit per element. for tempin = 0.0d0 always will be lin=1, array filled with zero's 
             lin1 = Int(lchar / digl + 0.5)
         Else

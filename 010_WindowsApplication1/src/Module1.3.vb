@@ -150,6 +150,12 @@ Partial Module Module1
 
                 lrem = lrem - 1
             Loop Until Math.Abs(tmp3) < 1 Or lrem = 0
+            ' A digit lifted past its true value leaves the remainder negative; one step back
+            ' corrects both.
+            If [rem](lout1) < 0 Then
+                Sub_array(res, lres, one, lone, res, lres)
+                Add_array([rem], lout1, div1, ldiv1, [rem], lout1)
+            End If
         End If
 
         in1(lin1) = absin1

@@ -420,6 +420,12 @@ Partial Module Module1
                 End If
                 lquot1 = lquot1 - 1
             Loop Until Math.Abs(trial) < 1 Or lquot1 = 0
+            ' A digit lifted past its true value leaves the remainder negative; one step back
+            ' corrects both.
+            If i2(lrem) < 0 Then
+                Sub_Int_array(i1, tmp6, ione, lone, i1, tmp6)
+                Add_Int_array(i2, lrem, div1, ldiv1, i2, lrem)
+            End If
         End If
         ' return signs to their original arrays
         in1(lin1) = tmp1

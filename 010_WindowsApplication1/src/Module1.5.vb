@@ -78,6 +78,7 @@ Partial Module Module1
             lrest = l1
             out1(1) = 0
             l2 = 1
+            quot(1) = 0 : lquot = 1
             Return
         End If
 
@@ -178,7 +179,6 @@ Partial Module Module1
                     ' pow minus the estimate and the digit above drops by one.
                     If (lrtot > 1) Then
                         out1(lrtot - 1) = pow - Int(i1)
-                        out1(lrtot) = out1(lrtot) - 1
                     End If
                     out1(lrtot) = out1(lrtot) - Int(i2) - 1
                 End If
@@ -198,7 +198,7 @@ Partial Module Module1
 
         If rest(lrest) < 0 Then 'must be less than a divisor not zero or negative
             ' Each pass takes one off the quotient and recomputes the remainder. It stops once the
-            ' remainder's top digit is positive, or after 30 passes.
+            ' remainder's top digit is not negative, or after 30 passes.
             k = 0
             Do
                 Print_Int_array("Div_Int_array " & Str(k) & " out1 ", out1, l2)
@@ -211,7 +211,7 @@ Partial Module Module1
                 If k = 5 Then
                     neg = 1
                 End If
-            Loop Until rest(lrest) > 0 Or k = 30
+            Loop Until rest(lrest) >= 0 Or k = 30
         End If
 
         If neg2 = 1 Then Print_Int_array("Div_Int_array " & Str(l2) & " out1 ", out1, l2)
@@ -257,7 +257,7 @@ Partial Module Module1
     ''' This divides by a single Long digit. The remainder is read from rest1(1), so it must fit in
     ''' one digit, which holds when div1 is at most pow.
     ''' </summary>
-    Public Sub Div_C_Int_array(ByVal in1() As Long, ByVal lin1 As Integer, ByVal div1 As Long, ByVal quot() As Long, ByRef lquot As Integer, ByVal rest As Long)
+    Public Sub Div_C_Int_array(ByVal in1() As Long, ByVal lin1 As Integer, ByVal div1 As Long, ByVal quot() As Long, ByRef lquot As Integer, ByRef rest As Long)
         'Divide Large integers held in arrays by a single divisor - output is quotient followed by remainder
         'output1 quot() a4 a3 a2 a1 a0
 
@@ -290,8 +290,8 @@ Partial Module Module1
         extra = 0
         retry = 0
 
-        ' A negative sign is removed from the caller's array, because arrays are shared even when
-        ' passed ByVal. This also switches on debug printing.
+        ' A negative sign is removed for the division and put back on the caller's array once it is
+        ' copied. This also switches on debug printing.
         If in1(lin1) < 0 Then
             test = -1
             neg = 1
@@ -314,8 +314,11 @@ Partial Module Module1
         For k = 0 To lin1
             in2(k) = in1(k)
         Next
+        If neg = 1 Then in1(lin1) = -in1(lin1)
         l1 = lin1
         l2 = l1 - 1
+        ' A one-digit dividend still gives a one-digit quotient.
+        If l2 = 0 Then l2 = 1
         lrtot = l2
 
         If neg2 = 1 Then
@@ -344,21 +347,21 @@ Partial Module Module1
             out1(1) = 0
             l2 = 1
             rest = 0
-            Exit Sub
+            GoTo Copy_result
         End If
 
         If qtest < 1 Then
             out1(1) = 0
             l2 = 1
             rest = in2(1)
-            Exit Sub
+            GoTo Copy_result
         End If
 
         If qtest = 1 Then
             out1(1) = 1
             l2 = 1
             rest = 0
-            Exit Sub
+            GoTo Copy_result
         End If
 
         i2 = qtest / (pow ^ (lrtot - 1))
@@ -428,7 +431,6 @@ Partial Module Module1
                 Else
                     If lrtot > 1 Then
                         out1(lrtot - 1) = pow - Int(i1)
-                        out1(lrtot) = out1(lrtot) - 1
                     End If
                     out1(lrtot) = out1(lrtot) - Int(i2) - 1
                 End If
@@ -459,7 +461,7 @@ Partial Module Module1
                 If retry = 4 Then
                     neg2 = 1
                 End If
-            Loop Until (rest1(lrest1) > 0 Or retry = 30)
+            Loop Until (rest1(lrest1) >= 0 Or retry = 30)
         End If
 
         rest = rest1(1)
@@ -484,12 +486,16 @@ Partial Module Module1
             Next
         End If
 
+Copy_result:
         For k = 0 To l2
             quot(k) = out1(k)
         Next
         lquot = l2
 
+        ' The quotient takes the dividend's sign, and so does the remainder.
         If neg = 1 Then
+            quot(lquot) = -quot(lquot)
+            rest = -rest
         End If
 
         If retry > 4 Then

@@ -156,7 +156,9 @@ Partial Module Module1
             ' The loop exits when Test_Simple_array returns 0 for t*t against s*s - in1. The
             ' factors are then s-t and s+t.
             ls = Test_Simple_array(n, b, s1, ls1)
-        Loop Until ls = 0 Or lc < 0
+            ' Past s + t > in1 no split is left to find, as for twice an odd number.
+            Call Add_array(s, a, t, lt, rm, c)
+        Loop Until ls = 0 Or Test_Simple_array(rm, c, in1, lin1) > 0
         If ls = 0 Then
             Call Sub_array(s, a, t, lt, out1, lout1)
             Call Add_array(s, a, t, lt, out2, lout2)
@@ -222,7 +224,9 @@ Partial Module Module1
             ' The loop exits when Test_Int_Simple_array returns 0. The factors are then s-t and
             ' s+t.
             ls = Test_Int_Simple_array(n, b, s1, ls1)
-        Loop Until ls = 0 Or lc < 0
+            ' Past s + t > in1 no split is left to find, as for twice an odd number.
+            Add_Int_array(s, a, t, lt, rm, c)
+        Loop Until ls = 0 Or Test_Int_Simple_array(rm, c, in1, lin1) > 0
 
         If ls = 0 Then
             Sub_Int_array(s, a, t, lt, out1, lout1)
@@ -424,8 +428,8 @@ Partial Module Module1
                     'i_n2(1:ip) = i_n2(1:ip) * 2
                     i_n2(ilc1) = ip1 + i_n2(ilc1) * 2
                     ip1 = 0
-                    ' Carry into the next digit once a digit exceeds pow.
-                    If i_n2(ilc1) > pow Then
+                    ' Carry into the next digit once a digit reaches pow.
+                    If i_n2(ilc1) >= pow Then
                         i_n2(ilc1) = i_n2(ilc1) - pow
                         ip1 = 1
                     End If
@@ -457,6 +461,7 @@ Partial Module Module1
                         End If
                         i_n2(ilc1) = i_n2z(ilc1)
                     Next
+                    ip = ilast
 
                     ' With an even pow the lowest digit has the parity of the whole number. A
                     ' value of the other parity than xval cannot equal it, so doubling continues
@@ -468,7 +473,7 @@ Partial Module Module1
                             i_n2(ilc1) = ip1 + i_n2(ilc1) * 2
                             'i_n2(1:ip) = i_n2(1:ip) * 2
                             ip1 = 0
-                            If i_n2(ilc1) > pow Then
+                            If i_n2(ilc1) >= pow Then
                                 i_n2(ilc1) = i_n2(ilc1) - pow
                                 ip1 = 1
                             End If
@@ -501,6 +506,7 @@ Partial Module Module1
                                 End If
                                 i_n2(ilc1) = i_n2z(ilc1)
                             Next
+                            ip = ilast
                         End If
                     Loop
 

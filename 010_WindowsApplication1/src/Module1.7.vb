@@ -263,7 +263,7 @@ TELOS3:
         Div_int_array(a1, dla1, n2, dln2, div3, ip, mod3, lmod3)
 
     End Sub
-    Public Sub Mod_C_Int_array(ByVal a1() As Int64, ByVal dla1 As Integer, ByVal n2 As Int64, ByVal mod3 As Int64)
+    Public Sub Mod_C_Int_array(ByVal a1() As Int64, ByVal dla1 As Integer, ByVal n2 As Int64, ByRef mod3 As Int64)
         ' find modulus of  array (a1,dla1) mod n2
         Dim div3(100) As Int64
 
@@ -424,7 +424,7 @@ TELOS3:
         ierr = 0
         lc = 0
         Do 'EDW EINAI I YPOLOGISMOS KALI 'KA7ETI GIA TOU POWA   
-            ' Parity is read from p(1) alone, and the loop stops once p(1) is 0.
+            ' Parity is read from p(1) alone, and the loop stops once p is 0.
             If (p(1) Mod 2 = 1) Then
                 If trep = 2 Then Print_array("Modular_exp_array " & Str(lc) & " base ", base33, L2)
                 Mul_array(result, lresult, base33, L2, prod, rest)
@@ -449,7 +449,7 @@ TELOS3:
             If trep = 1 Then Print_array("Modular_exp_array " & Str(lc) & " expp3 ", p, L1)
 
             lc = lc + 1
-        Loop While p(1) <> 0
+        Loop While p(1) <> 0 Or L1 > 1
 
         If trep = 1 Then Print_array("Modular_exp_array " & Str(lc) & " result ", result, lresult)
         If trep = 1 Then Print_array("Modular_exp_array " & Str(lc) & " n ", n33, ln3)

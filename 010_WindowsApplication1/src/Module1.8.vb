@@ -88,7 +88,7 @@ Partial Module Module1
 
             lc = lc + 1
 
-        Loop Until c(1) = 0
+        Loop Until c(1) = 0 And lexpp = 1
 
         If print = 1 Then Print_Int_array("Modular_exp_Int_array " & Str(lc) & " result ", result, lresult)
         If print = 1 Then Print_Int_array("Modular_exp_Int_array " & Str(lc) & " n ", n33, ln3)
@@ -182,7 +182,7 @@ Partial Module Module1
 
             lc = lc + 1
 
-        Loop Until c(1) = 0
+        Loop Until c(1) = 0 And lexpp = 1
 
         If print = 1 Then Print_array("Modular_exp_array " & Str(lc) & " result ", result, lresult)
         If print = 1 Then Print_array("Modular_exp_array " & Str(lc) & " n ", n33, ln3)
@@ -272,7 +272,7 @@ Partial Module Module1
 
             lc = lc + 1
 
-        Loop Until c(1) = 0
+        Loop Until c(1) = 0 And lexpp = 1
 
         If print = 1 Then Print_Int_array("Modular_2_exp_Int_array " & Str(lc) & " result ", result, lresult)
         If print = 1 Then Print_Int_array("Modular_2_exp_Int_array " & Str(lc) & " n ", n33, ln3)
@@ -324,7 +324,7 @@ Partial Module Module1
         End If
 
         If asign2 < 0 Then
-            in2(lin2) = -in2(lin2)
+            in2(lin2) = Math.Abs(in2(lin2))
             asign0 = -1 * asign0
         End If
 
@@ -418,7 +418,7 @@ Partial Module Module1
         End If
 
         If asign2 < 0 Then
-            p2(lp2) = -p2(lp2)
+            p2(lp2) = Math.Abs(p2(lp2))
             asign0 = -1 * asign0
         End If
 

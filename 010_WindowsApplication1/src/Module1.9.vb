@@ -51,7 +51,7 @@ Partial Module Module1
         End If
 
         If tem_cond2 < 0 Then
-            in2(lin2) = -in2(lin2)
+            in2(lin2) = Math.Abs(in2(lin2))
             pflag = pflag * -1
         End If
 
@@ -137,7 +137,7 @@ Partial Module Module1
         End If
 
         If tem_cond2 < 0 Then
-            in2(lin2) = -in2(lin2)
+            in2(lin2) = Math.Abs(in2(lin2))
             pflag = pflag * -1
         End If
 
@@ -211,7 +211,7 @@ Partial Module Module1
         End If
 
         If tem2 < 0 Then
-            p2(lp2) = -p2(lp2)
+            p2(lp2) = Math.Abs(p2(lp2))
             buf_sign = buf_sign * -1
         End If
 
@@ -532,10 +532,10 @@ Partial Module Module1
             Else
                 Lex = pin(lin) * pow ^ (lin - 1) + pin(lin - 1) * pow ^ (lin - 2) + pin(lin - 2) * pow ^ (lin - 3)
             End If
-            ' A zero estimate returns at once with a remainder of 0 of length 1, and out2 and
-            ' lout2 are not written.
+            ' A zero estimate returns at once with a root and a remainder of 0 of length 1.
             If Lex = 0 Then
                 error_out(1) = 0 : max_sq = 1 : prest(1) = 0 : lrest = 1
+                out2(1) = 0 : lout2 = 1
                 Exit Sub
             End If
             ' The floating-point root is split into base pow groups from the top down, taking the
@@ -597,6 +597,12 @@ Partial Module Module1
         Mul_array(temp_out, max, temp_out, max, temp1, min_rem)
         If debug = 1 Then Print_array("Sqr_array " & Str(Lcs) & " p5 ", temp1, min_rem)
         Sub_array(pin, lin, temp1, min_rem, prest, lrest)
+        ' Passes that end on the larger of two alternating values leave the root one too large.
+        If prest(lrest) < 0 Then
+            Sub_array(temp_out, max, one, lone, temp_out, max)
+            Mul_array(temp_out, max, temp_out, max, temp1, min_rem)
+            Sub_array(pin, lin, temp1, min_rem, prest, lrest)
+        End If
         If debug = 1 Then Print_array("Sqr_array " & Str(Lcs) & " prest", prest, lrest)
 
         For i = 0 To max

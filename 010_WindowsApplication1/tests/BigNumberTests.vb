@@ -1,5 +1,6 @@
 Imports WindowsApplication1
 
+<Collection("Module1")>
 Public Class BigNumberTests
 
     Private ReadOnly f As Form1
@@ -81,6 +82,14 @@ Public Class BigNumberTests
     End Sub
 
     <Fact>
+    Sub DivTakesBackAnOvershootingDigit()
+        f.Tdivpar1.Text = "1"
+        f.Tdigl.Text = "3"
+        AssertDiv("9999 9999", "99999999", "10000")
+        AssertDiv("212949025 371765", "79174447866765", "371800")
+    End Sub
+
+    <Fact>
     Sub SqrRootOfTheProduct()
         f.Tsqrpar1.Text = "2"
         f.Tn1.Text = "12345"
@@ -111,6 +120,15 @@ Public Class BigNumberTests
     Sub FermatFactorsTheDefaultProduct()
         f.Tfermatpar1.Text = "1"
         AssertBoth("12301969923079 3347831 3674609 1 1", BothModes(f.FermatButton, f.Tn3, f.Tn4, f.Tn5, f.Tnn4, f.Tnn5))
+    End Sub
+
+    ' Twice an odd number has no split; the search ends once s + t passes n.
+    <Fact>
+    Sub FermatStopsWhenNoSplitIsLeft()
+        f.Tfermatpar1.Text = "1"
+        f.Tn6.Text = "2"
+        f.Tn7.Text = "15"
+        AssertBoth("30  11", BothModes(f.FermatButton, f.Tn3, f.TLc5))
     End Sub
 
     <Fact>
