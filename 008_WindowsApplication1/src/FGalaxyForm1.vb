@@ -54,8 +54,8 @@ Public Class FGalaxyForm1
     Public Const CancelSt As Integer = 3
     Public Const Endst As Integer = 0
     ''' <summary>
-    ''' Every row is drawn here first, so the picture size must stay within Maxpixels (2000) in each
-    ''' direction.
+    ''' Every row is drawn here first. They start at Maxpixels (2000) in each direction and Main
+    ''' makes them larger for a larger picture.
     ''' </summary>
     Public bmp As New Bitmap(Maxpixels, Maxpixels)
     Public bmp1 As New Bitmap(Maxpixels, 1)
@@ -136,6 +136,10 @@ Public Class FGalaxyForm1
         ' Picture slots only go up to pictdim, and slot + 1 is written too.
         If picture1 >= pictdim Then picture1 = pictdim - 1
         GETScreen()
+        If xmax > bmp.Width Or ymax > bmp.Height Then
+            bmp = New Bitmap(Math.Max(Maxpixels, CInt(xmax)), Math.Max(Maxpixels, CInt(ymax)))
+            bmp1 = New Bitmap(bmp.Width, 1) : bmp2 = New Bitmap(bmp.Width, 1) : bmp3 = New Bitmap(bmp.Width, 1)
+        End If
 
         sheight = FGalaxyForm2.PictureBox1.Height
         swidth = FGalaxyForm2.PictureBox1.Width

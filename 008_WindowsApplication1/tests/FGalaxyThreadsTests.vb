@@ -100,6 +100,13 @@ Public Class FGalaxyThreadsTests
     End Sub
 
     <Fact>
+    Sub PicturesAbove2000PixelsAreDrawn()
+        Render(2001, 4)
+        Assert.Equal(2001, f2.PictureBox1.Image.Width)
+        Assert.Equal(2001, f1.bmp3.Width)
+    End Sub
+
+    <Fact>
     Sub LastViewSlotStaysInTheArrays()
         f1.TBpicture.Text = "40"
         Render(40)
