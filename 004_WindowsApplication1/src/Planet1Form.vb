@@ -299,6 +299,9 @@ Partial Public Class Planet1Form
         If rnp > 0 Then
 
             rnp = 0
+            ' Before worker 1 has taken its first count, as in a hold on the first step, no
+            ' count change would cancel it.
+            If lnp = 0 Then state(1) = CancelSt
 
         Else
 
