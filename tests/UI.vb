@@ -53,6 +53,19 @@ Module UI
                End Function
     End Function
 
+    ' Clicks the button once from a timer as soon as the condition holds, while a job pumps
+    ' messages. Dispose the timer when the job is done.
+    Function ClickWhen(ByVal button As Button, ByVal condition As Func(Of Boolean)) As Timer
+        Dim t As New Timer With {.Interval = 1}
+        AddHandler t.Tick, Sub()
+                               If Not condition() Then Return
+                               t.Stop()
+                               button.PerformClick()
+                           End Sub
+        t.Start()
+        Return t
+    End Function
+
     ' Calls a control's protected event raiser, such as OnClick or OnMouseDown.
     Sub Raise(ByVal target As Control, ByVal raiser As String, ByVal e As EventArgs)
         GetType(Control).GetMethod(raiser, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(target, {e})

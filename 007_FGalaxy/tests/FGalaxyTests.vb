@@ -122,14 +122,8 @@ Public Class FGalaxyTests
         Render(101)
         f1.TBdirname.Text = dir
         f1.TBfilename.Text = "t"
-        ' A second Start once the file is open is refused.
-        Dim t As New Timer With {.Interval = 1}
-        AddHandler t.Tick, Sub()
-                               If f1.filenm = "" Then Return
-                               t.Stop()
-                               f1.ButtonStart.PerformClick()
-                           End Sub
-        t.Start()
+        ' A second Start while the file is written, below its first row, is refused.
+        Dim t = ClickWhen(f1.ButtonStart, Function() f1.filenm <> "" And Val(f1.TBcmax2.Text) < 100)
         Render(101)
         t.Dispose()
         Assert.True(f1.ButtonStart.Enabled)
