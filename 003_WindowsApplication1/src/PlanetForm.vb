@@ -392,8 +392,8 @@ Public Class PlanetForm
 
         seccntT.Text = Str(seccnt(1))
         Dim pl As Integer
-        ' Negative entries show body 0, and entries above idim show body idim. The text is read on every report, so the chosen body can
-        ' change during a run.
+        ' Negative entries show body 0, and entries above idim show body idim. The text is read on
+        ' every report, so the chosen body can change during a run.
         pl = Val(pl1T.Text)
         If pl < 0 Then pl = 0
         If pl > idim Then pl = idim
