@@ -84,6 +84,7 @@ Partial Module Module1
                 ' Scales the estimate to the digit at d1. With pow=10, tdiv1=470 and d1=3,
                 ' sig=4.7. On the first pass d1 shifts until sig lies in 1 to pow.
                 sig = tdiv1 / (pow ^ (d1 - 1)) '1.7 -> sig = 0  1.9-> sign = 1
+                If d1 = 0 Then sig = tdiv1 * pow
                 If (Lcd = 1) Then
                     If (sig >= pow) Then : sig = sig / pow : d1 = d1 + 1 : L2 = d1 : End If
                     If (d1 > 1 And sig < 1) Then : sig = sig * pow : d1 = d1 - 1 : L2 = d1 : End If
@@ -91,11 +92,11 @@ Partial Module Module1
                 ' *** patch for leading 1 in array ***
                 If (d1 = 1) Then sig = sig + 0.0001 '7.19
 
-                If (sign_tdiv0 = 1) Then
-                    ' A negative estimate means the remainder has gone below zero, and then no
-                    ' digit is added.
-                    q(d1) = q(d1) + Int(sig)
-                End If
+                ' The signed estimate goes in through Add_array, which carries a digit of pow or
+                ' more and takes a negative one back off the quotient.
+                Dim dig = New Object(100) {}
+                dig(d1) = sign_tdiv0 * Int(sig)
+                Add_array(q, L2, dig, d1, q, L2)
                 If (L = 1) Then Array_Asci(q, L2, sdiv1)
 
                 Mul_array(div1, ldiv1, q, L2, p5, lp5)
@@ -119,6 +120,11 @@ Partial Module Module1
             If in2(L1) < 0 Then
                 Sub_array(q, L2, one, lone, q, L2)
                 Add_array(in2, L1, div1, ldiv1, in2, L1)
+            ElseIf Test_Abs_array(in2, L1, div1, ldiv1) >= 0 Then
+                ' A digit cut short leaves a whole divisor in the remainder; one step on
+                ' corrects both.
+                Add_array(q, L2, one, lone, q, L2)
+                Sub_array(in2, L1, div1, ldiv1, in2, L1)
             End If
         End If
 

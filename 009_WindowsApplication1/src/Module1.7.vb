@@ -314,10 +314,11 @@ Partial Module Module1
                 End If
 
 
-                If (neg2 = 1) Then
-                    [rem](lpp) = [rem](lpp) + Int(k)
-
-                End If
+                ' The signed estimate goes in through Add_Int_array, which carries a digit of pow or
+                ' more and takes a negative one back off the quotient.
+                Dim dig(100) As Long
+                dig(lpp) = neg2 * Int(k)
+                Add_Int_array([rem], la, dig, lpp, [rem], la)
 
                 If (neg = 1) Then
                     Array_Int_Asci([rem], la, ab)
@@ -342,6 +343,11 @@ Partial Module Module1
             If p1(ln) < 0 Then
                 Sub_Int_array([rem], la, ione, lone, [rem], la)
                 Add_Int_array(p1, ln, div1, ldiv1, p1, ln)
+            ElseIf Test_Abs_Int_array(p1, ln, div1, ldiv1) >= 0 Then
+                ' A digit cut short leaves a whole divisor in the remainder; one step on
+                ' corrects both.
+                Add_Int_array([rem], la, ione, lone, [rem], la)
+                Sub_Int_array(p1, ln, div1, ldiv1, p1, ln)
             End If
         End If
 

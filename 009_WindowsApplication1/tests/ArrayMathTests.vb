@@ -13,9 +13,9 @@ Public Class ArrayMathTests
     End Sub
 
     <Fact>
-    Sub DivisionKeepsTheDividendsSignAndTakesBackAnOvershoot()
+    Sub DivisionKeepsTheDividendsSignAndCorrectsItsDigitEstimates()
         frontback_test = 1
-        For Each c In {({"10", "-3", "-3 1"}), ({"-10", "3", "-3 -1"}), ({"99999999", "10000", "9999 9999"}), ({"79174447866765", "371800", "212949025 371765"})}
+        For Each c In {({"10", "-3", "-3 1"}), ({"-10", "3", "-3 -1"}), ({"99999999", "10000", "9999 9999"}), ({"79174447866765", "371800", "212949025 371765"}), ({"1000000498999500500", "1000000999", "999999500 0"}), ({"5000002994998001", "1000000999", "4999997 1000000998"}), ({"40490012600", "4708141", "8600 0"}), ({"1298827548574207900", "8896078", "146000018050 0"})}
             Dim la, lb, lq, lr As Integer
             Dim a = L(c(0), la), b = L(c(1), lb), q(100) As Long, r(100) As Long
             Div_int_array(a, la, b, lb, q, lq, r, lr)
@@ -25,6 +25,12 @@ Public Class ArrayMathTests
             Div_array(oa, ma, ob, mb, oq, mq, orr, mr)
             Assert.Equal(c(2), S(oq, mq) & " " & S(orr, mr))
         Next
+        ' Equal lengths at n digit 9 put the first digit at position 0 before it is moved up.
+        Global.WindowsApplication1.My.MyProject.Forms.Form1.Tdigl.Text = "9"
+        Dim m1 As Object = 0, m2 As Object = 0, m3 As Object = 0, m4 As Object = 0
+        Dim n1 = O("99999999", m1), n2 = O("-99999999", m2), n3(100) As Object, n4(100) As Object
+        Div_array(n1, m1, n2, m2, n3, m3, n4, m4)
+        Assert.Equal("-1 0", S(n3, m3) & " " & S(n4, m4))
         frontback_test = 1
     End Sub
 

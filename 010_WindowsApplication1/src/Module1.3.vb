@@ -128,9 +128,11 @@ Partial Module Module1
                 If debug_test = 1 Then
                 End If
 
-                If carry = 1 Then
-                    res(lrem) = res(lrem) + Int(tmp4)
-                End If
+                ' The signed estimate goes in through Add_array, which carries a digit of pow or
+                ' more and takes a negative one back off the quotient.
+                Dim dig(100) As Object
+                dig(lrem) = carry * Int(tmp4)
+                Add_array(res, lres, dig, lrem, res, lres)
                 If debug_test = 1 Then
                     Array_Asci(res, lres, msg)
                 End If
@@ -155,6 +157,11 @@ Partial Module Module1
             If [rem](lout1) < 0 Then
                 Sub_array(res, lres, one, lone, res, lres)
                 Add_array([rem], lout1, div1, ldiv1, [rem], lout1)
+            ElseIf Test_Abs_array([rem], lout1, div1, ldiv1) >= 0 Then
+                ' A digit cut short leaves a whole divisor in the remainder; one step on
+                ' corrects both.
+                Add_array(res, lres, one, lone, res, lres)
+                Sub_array([rem], lout1, div1, ldiv1, [rem], lout1)
             End If
         End If
 

@@ -402,8 +402,11 @@ Partial Module Module1
                 End If
                 If ind_Renamed = 1 Then
                 End If
-                ' Long digits start at zero, so += places the new digit.
-                If (iSgn1 = 1) Then i1(lquot1) += Int(tmp5)
+                ' The signed estimate goes in through Add_Int_array, which carries a digit of pow or
+                ' more and takes a negative one back off the quotient.
+                Dim dig(100) As Long
+                dig(lquot1) = iSgn1 * Int(tmp5)
+                Add_Int_array(i1, tmp6, dig, lquot1, i1, tmp6)
                 If ind_Renamed = 1 Then
                     Array_Int_Asci(i1, tmp6, c_Renamed)
                 End If
@@ -425,6 +428,11 @@ Partial Module Module1
             If i2(lrem) < 0 Then
                 Sub_Int_array(i1, tmp6, ione, lone, i1, tmp6)
                 Add_Int_array(i2, lrem, div1, ldiv1, i2, lrem)
+            ElseIf Test_Abs_Int_array(i2, lrem, div1, ldiv1) >= 0 Then
+                ' A digit cut short leaves a whole divisor in the remainder; one step on
+                ' corrects both.
+                Add_Int_array(i1, tmp6, ione, lone, i1, tmp6)
+                Sub_Int_array(i2, lrem, div1, ldiv1, i2, lrem)
             End If
         End If
         ' return signs to their original arrays

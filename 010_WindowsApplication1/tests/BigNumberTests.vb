@@ -82,11 +82,15 @@ Public Class BigNumberTests
     End Sub
 
     <Fact>
-    Sub DivTakesBackAnOvershootingDigit()
+    Sub DivCorrectsItsDigitEstimates()
         f.Tdivpar1.Text = "1"
         f.Tdigl.Text = "3"
         AssertDiv("9999 9999", "99999999", "10000")
         AssertDiv("212949025 371765", "79174447866765", "371800")
+        AssertDiv("999999500 0", "1000000498999500500", "1000000999")
+        AssertDiv("4999997 1000000998", "5000002994998001", "1000000999")
+        AssertDiv("8600 0", "40490012600", "4708141")
+        AssertDiv("146000018050 0", "1298827548574207900", "8896078")
     End Sub
 
     <Fact>
