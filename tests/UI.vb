@@ -53,14 +53,14 @@ Module UI
                End Function
     End Function
 
-    ' Clicks the button once from a timer as soon as the condition holds, while a job pumps
+    ' Runs the action once from a timer as soon as the condition holds, while a job pumps
     ' messages. Dispose the timer when the job is done.
-    Function ClickWhen(ByVal button As Button, ByVal condition As Func(Of Boolean)) As Timer
+    Function DoWhen(ByVal action As Action, ByVal condition As Func(Of Boolean)) As Timer
         Dim t As New Timer With {.Interval = 1}
         AddHandler t.Tick, Sub()
                                If Not condition() Then Return
                                t.Stop()
-                               button.PerformClick()
+                               action()
                            End Sub
         t.Start()
         Return t

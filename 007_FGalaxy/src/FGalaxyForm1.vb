@@ -97,6 +97,9 @@ Public Class FGalaxyForm1
         Dim bm As Bitmap
         Dim progname As String = "Fractal Galaxies Demonstration"
 
+        ' While a file is written Start is off, and a double-click on the picture, which calls Main
+        ' directly, is refused as well.
+        If Not ButtonStart.Enabled Then Exit Sub
         buffersize = 2
         ' Caps the starting slot below pictdim, so slot + 1 stays within the view arrays.
         If picture1 >= pictdim Then picture1 = pictdim - 1
@@ -192,8 +195,10 @@ Public Class FGalaxyForm1
         Amplification = Int(Math.Sqrt(Amplification) + 0.5)
         TBamplification.Text = Amplification
         Call BinaryFile_Init()
+        ' A Start during DoEvents may name a file for its own run, so this run keeps its own choice.
+        Dim saving As Boolean = (filenm <> "")
         ' A second Start while the file is written would close its stream under this render.
-        ButtonStart.Enabled = (filenm = "")
+        ButtonStart.Enabled = Not saving
         ystrt = 0
         ycnt = ymax - 1
         stp = 1
@@ -239,7 +244,7 @@ Public Class FGalaxyForm1
 
                 ' BinaryFile reads Me.rgbx, which GetArgbcolor has just set for this pixel, so it
                 ' must follow that call.
-                If filenm <> "" Then Call BinaryFile()
+                If saving Then Call BinaryFile()
             Next xpnt
             ' With continuous = 1 the image is reassigned every row so the render shows as it
             ' progresses. With 0 it shows once at the end.
@@ -255,7 +260,7 @@ Public Class FGalaxyForm1
         timer2 = Microsoft.VisualBasic.DateAndTime.Timer
         TBtime.Text = Str(Int((timer2 - timer1) * 100#) / 100#)
 
-        If filenm = "" Then Exit Sub
+        If Not saving Then Exit Sub
 
         ' The stream exists only when a file name was given, hence the early exit above.
         inputfile.Close()

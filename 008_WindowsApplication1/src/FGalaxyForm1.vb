@@ -132,6 +132,9 @@ Public Class FGalaxyForm1
         Dim deltax As Double, deltay As Double
         Dim progname As String = "Fractal Galaxies Demonstration"
 
+        ' While a file is written Start is off, and a double-click on the picture, which calls Main
+        ' directly, is refused as well.
+        If Not ButtonStart.Enabled Then Exit Sub
         buffersize = 2
         ' Picture slots only go up to pictdim, and slot + 1 is written too.
         If picture1 >= pictdim Then picture1 = pictdim - 1
@@ -249,8 +252,10 @@ Public Class FGalaxyForm1
 
 
         BinaryFile_Init()
+        ' A Start during DoEvents may name a file for its own run, so this run keeps its own choice.
+        Dim saving As Boolean = (filenm <> "")
         ' A second Start while the file is written would close its stream under this render.
-        ButtonStart.Enabled = (filenm = "")
+        ButtonStart.Enabled = Not saving
         Dim istary As Double, iendy As Double
 
         istary = 0
@@ -340,7 +345,7 @@ getout:
                 '  Data recording begin
                 Dim bitalpha, bitred, bitgreen, bitblue As Single
                 bitalpha = 255
-                If filenm <> "" Then
+                If saving Then
                     For k = 0 To xmax - 1
                         testblank = 0
                         ' testblank must be set before the last pixel of a row, because BinaryFile
@@ -384,7 +389,7 @@ getout:
 
         Cancel(CSng(1))
         TBnp.Text = Str(np)
-        If filenm = "" Then Exit Sub
+        If Not saving Then Exit Sub
         ' inputfile is open only when a file name was given.
         inputfile.Close()
         ButtonStart.Enabled = True

@@ -118,11 +118,21 @@ Public Class FGalaxyThreadsTests
         Dim dir = IO.Path.Combine(IO.Path.GetTempPath(), "fgalaxy008") & IO.Path.DirectorySeparatorChar
         IO.Directory.CreateDirectory(dir)
         Assert.True(f1.TBdirname.Bottom <= f1.ClientSize.Height And f1.TBdirname.Right <= f1.ClientSize.Width)
+        ' A file named during a render without one is written whole by the Start that names it.
+        Dim t = DoWhen(Sub()
+                           f1.TBdirname.Text = dir
+                           f1.TBfilename.Text = "t"
+                           f1.ButtonStart.PerformClick()
+                       End Sub, Function() Val(f1.TBcmax2.Text) > 10)
         Render(102, 4)
-        f1.TBdirname.Text = dir
-        f1.TBfilename.Text = "t"
-        ' A second Start while the file is written, below its first row, is refused.
-        Dim t = ClickWhen(f1.ButtonStart, Function() f1.filenm <> "" And Val(f1.TBcmax2.Text) < 100)
+        t.Dispose()
+        ' While the file is written, below its first row, a second Start and a double-click on two
+        ' picked corners are refused.
+        f1.TBcmax2.Text = ""
+        t = DoWhen(Sub()
+                       f1.ButtonStart.PerformClick()
+                       Press(60, 50) : Press(10, 20) : Press(10, 20, "OnMouseDoubleClick")
+                   End Sub, Function() f1.TBcmax2.Text <> "" And Val(f1.TBcmax2.Text) < 100)
         Render(102, 4)
         t.Dispose()
         Assert.True(f1.ButtonStart.Enabled)
