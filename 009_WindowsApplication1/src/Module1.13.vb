@@ -394,11 +394,11 @@ Partial Module Module1
 
 
         Next
-        ' Only one leading zero limb is trimmed, which is enough when both inputs have nonzero top
-        ' limbs.
-        If out2(lsum) = 0 Then
+        ' Leading zero limbs are trimmed. Nonzero top limbs leave at most one; a zero input, such as
+        ' a zero quotient, leaves a zero of length 1.
+        Do While lsum > 1 And out2(lsum) = 0
             lsum = lsum - 1
-        End If
+        Loop
         ' The sign goes on the top limb, following the convention of the inputs.
         If lorig < 1 Then
             out2(lsum) = out2(lsum) * -1

@@ -241,10 +241,10 @@ Partial Module Module1
             Next
         Next
         ' Blocks of lengths lin1 and lin2 give at most lin1 + lin2 blocks, for example 2 and 3
-        ' give 5. Only one leading zero block is trimmed.
-        If d2(rpt2) = 0 Then
+        ' give 5. Leading zero blocks are trimmed, down to length 1 for a zero input.
+        Do While rpt2 > 1 And d2(rpt2) = 0
             rpt2 = rpt2 - 1
-        End If
+        Loop
 
         ' The sign goes on the top block after trimming, so it sits on the same block the returned
         ' length points to.

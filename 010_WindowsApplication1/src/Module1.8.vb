@@ -371,9 +371,9 @@ Partial Module Module1
         Next
 
 
-        ' Only one zero block is trimmed. When both top blocks are non-zero, the product has at
-        ' least lin1+lin2-1 blocks, so one trim is enough.
-        If a(j) = 0 Then j = j - 1
+        ' Leading zero blocks are trimmed. When both top blocks are non-zero, the product has at
+        ' least lin1+lin2-1 blocks, and a zero input gives a zero of length 1.
+        Do While j > 1 And a(j) = 0 : j = j - 1 : Loop
         If asign0 < 1 Then a(j) = a(j) * -1
         ' The caller's top blocks get back the values saved before negation.
         in1(lin1) = asign1

@@ -167,9 +167,10 @@ Partial Module Module1
             Next
         Next
 
-        If temp1(max) = 0 Then
+        ' Leading zeros are dropped, down to length 1 when an input is zero.
+        Do While max > 1 And temp1(max) = 0
             max = max - 1
-        End If
+        Loop
 
         If pflag < 1 Then
             temp1(max) = temp1(max) * -1

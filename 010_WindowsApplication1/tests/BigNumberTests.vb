@@ -72,6 +72,8 @@ Public Class BigNumberTests
         Raise(f.TFB, "OnClick", EventArgs.Empty)
         AssertDiv("-12345678901234567 -5", "-86419752308641974", "7")
         AssertDiv("12345678901234567 -5", "-86419752308641974", "-7")
+        ' A zero quotient times a longer divisor is a zero of length 1.
+        AssertDiv("0 -570", "-570", "-293651180")
     End Sub
 
     <Fact>
