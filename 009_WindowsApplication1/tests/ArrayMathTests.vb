@@ -37,24 +37,7 @@ Public Class ArrayMathTests
     ' 2000 halves to 1000, whose low limb is 0 at n digit 3.
     <Fact>
     Sub PowersWithAZeroLowExponentLimbAndSquaresOfNegatives()
-        Dim lb, le, ln, lr, lc, h As Integer
-        Dim b = L("3", lb), ex = L("2000", le), n = L("1000003", ln), r(100) As Long
-        Modular_exp_Int_array(b, lb, ex, le, n, ln, r, lr, lc, h)
-        Assert.Equal("566576", S(r, lr))
-        Modular_2_exp_Int_array(ex, le, n, ln, r, lr, lc, h)
-        Assert.Equal("555042", S(r, lr))
-        Dim mb As Object = 0, mex As Object = 0, mn As Object = 0, mr As Object = 0, mc As Object = 0, mh As Object = 0
-        Dim ob = O("3", mb), oex = O("2000", mex), onn = O("1000003", mn), orr(100) As Object
-        Modular_exp_array(ob, mb, oex, mex, onn, mn, orr, mr, mc, mh)
-        Assert.Equal("566576", S(orr, mr))
-        Modular_2_exp_array(oex, mex, onn, mn, orr, mr, mc, mh)
-        Assert.Equal("555042", S(orr, mr))
-        Dim lm As Integer, m = L("-1234567", lm), p(100) As Long, lp As Integer
-        Mul_Int_array(m, lm, m, lm, p, lp)
-        Assert.Equal("1524155677489", S(p, lp))
-        Dim om As Object = 0, omm = O("-1234567", om), op(100) As Object, olp As Object = 0
-        Mul_array(omm, om, omm, om, op, olp)
-        Assert.Equal("1524155677489", S(op, olp))
+        PowersAndSquaresAtNDigit3()
     End Sub
 
     ' Doubling meets limbs of 500, half the base, on the way to 2^5000.
