@@ -56,8 +56,8 @@ Partial Public Class FibonacciPPForm
         numberToCompute = Convert.ToInt32(NumericUpDown1.Value)
         ' Clamped to 9 so the smallest term, n-8, is at least 1.
         If numberToCompute < dn Then
-            numberToCompute = 9
-            NumericUpDown1.Value = 9
+            numberToCompute = dn
+            NumericUpDown1.Value = dn
         End If
         npr = Convert.ToInt32(NumericUpDown2.Value)
         If npr > numberToCompute Then
@@ -82,7 +82,7 @@ Partial Public Class FibonacciPPForm
             ' terms. Slots above np are left alone.
             If np > 1 Then
                 For j As Integer = 2 To np
-                    state(j) = 1
+                    state(j) = StartSt
                 Next
             End If
             ' The main thread and each worker write only their own nnout entries for a given
@@ -184,7 +184,6 @@ Partial Public Class FibonacciPPForm
     ''' or on CancelSt from Assign, leaving its slot at StopSt.
     ''' </summary>
     Private Sub backgroundWorker1_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles backgroundWorker1.DoWork
-        Dim mainworker As System.ComponentModel.BackgroundWorker = CType(sender, System.ComponentModel.BackgroundWorker)
         Do
             If state(2) = StartSt Then
                 state(2) = ActiveSt
@@ -206,7 +205,6 @@ Partial Public Class FibonacciPPForm
         state(2) = StopSt
     End Sub
     Private Sub backgroundWorker2_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles backgroundWorker2.DoWork
-        Dim mainworker As System.ComponentModel.BackgroundWorker = CType(sender, System.ComponentModel.BackgroundWorker)
         Do
             If state(3) = StartSt Then
                 state(3) = ActiveSt
@@ -225,7 +223,6 @@ Partial Public Class FibonacciPPForm
         state(3) = StopSt
     End Sub
     Private Sub backgroundWorker3_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles backgroundWorker3.DoWork
-        Dim mainworker As System.ComponentModel.BackgroundWorker = CType(sender, System.ComponentModel.BackgroundWorker)
         Do
             If state(4) = StartSt Then
                 state(4) = ActiveSt
@@ -244,7 +241,6 @@ Partial Public Class FibonacciPPForm
         state(4) = StopSt
     End Sub
     Private Sub backgroundWorker4_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker4.DoWork
-        Dim mainworker As System.ComponentModel.BackgroundWorker = CType(sender, System.ComponentModel.BackgroundWorker)
         Do
             If state(5) = StartSt Then
                 state(5) = ActiveSt
@@ -291,13 +287,13 @@ Partial Public Class FibonacciPPForm
                 Select Case i
                     Case 1
                     Case 2
-                        state(i) = 3
+                        state(i) = CancelSt
                     Case 3
-                        state(i) = 3
+                        state(i) = CancelSt
                     Case 4
-                        state(i) = 3
+                        state(i) = CancelSt
                     Case 5
-                        state(i) = 3
+                        state(i) = CancelSt
                 End Select
             End If
         Next
