@@ -2,10 +2,6 @@ Imports System.ComponentModel
 
 Public Class PlanetForm
 
-    Dim hh As Integer
-    Dim dhh As Integer
-    Dim dd As Integer
-    Dim ddd As Integer
     ''' <summary>
     ''' Indexed by body 0..idim; body 0 is the central mass.
     ''' </summary>
@@ -112,7 +108,7 @@ Public Class PlanetForm
         End If
     End Sub
 
-    Private Sub EndSyncButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EndAsyncButton.Click
+    Private Sub EndAsyncButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EndAsyncButton.Click
         ' np is nonzero while worker 1 runs. Once it has wound down, a second End quits the
         ' program.
         If np <> 0 Then
@@ -138,7 +134,7 @@ Public Class PlanetForm
         StateTpp5.Text = state(5)
     End Sub
 
-    Private Sub nProcT_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles nProcT.ValueChanged
+    Private Sub nProcT_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles nProcT.ValueChanged
         Dim nprock As Integer
         ' Acts only after Start has set npreq. Raising the count starts the extra workers.
         ' Lowering it only blanks labels here; worker 1 cancels the surplus when it sees npreq
@@ -173,7 +169,7 @@ Public Class PlanetForm
 
 
     ' This event handler is where the time-consuming work is done.
-    Private Sub backgroundWorker1_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorkerpp1.DoWork
+    Private Sub backgroundWorkerpp1_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorkerpp1.DoWork
         Dim worker As BackgroundWorker = CType(sender, BackgroundWorker)
         Dim dx, dy, dz As Double
         Dim ds As Double
@@ -244,7 +240,7 @@ Public Class PlanetForm
                 End If
             ElseIf state(1) = CancelSt Then
                 e.Cancel = True
-                state(1) = 0 'if desired
+                state(1) = Endst 'if desired
                 ' Slots above the cancelled ones may still hold Holdst from a hold.
                 For i = 2 To npmax
                     If state(i) = Holdst Then state(i) = Endst
@@ -320,7 +316,7 @@ Public Class PlanetForm
                         ' Positions use the velocities just updated in the force phase, so
                         ' velocity is updated first and position second.
                         x(j) = x(j) + vx(j) * dt
-                        y1New = CDbl(y(j) + vy(j) * dt)
+                        y1New = y(j) + vy(j) * dt
                         ' Counts only upward crossings of y=0 from strictly negative values.
                         ' Bodies start at y=0 moving in +y, so the start is not counted and the
                         ' first count comes after one full orbit.
@@ -513,7 +509,7 @@ Public Class PlanetForm
                     state(2) = ActiveSt
                     For j = inoip To nplanets Step np
                         x(j) = x(j) + vx(j) * dt
-                        y1New = CDbl(y(j) + vy(j) * dt)
+                        y1New = y(j) + vy(j) * dt
                         If y(j) < 0 And y1New > 0 Then Rev(j) = Rev(j) + 1  ' if crossed the line in positive y direction
                         y(j) = y1New
                         z(j) = z(j) + vz(j) * dt
@@ -612,7 +608,7 @@ Public Class PlanetForm
                     state(3) = ActiveSt
                     For j = inoip To nplanets Step np
                         x(j) = x(j) + vx(j) * dt
-                        y1New = CDbl(y(j) + vy(j) * dt)
+                        y1New = y(j) + vy(j) * dt
                         If y(j) < 0 And y1New > 0 Then Rev(j) = Rev(j) + 1  ' if crossed the line in positive y direction
                         y(j) = y1New
                         z(j) = z(j) + vz(j) * dt
@@ -710,7 +706,7 @@ Public Class PlanetForm
                     state(4) = ActiveSt
                     For j = inoip To nplanets Step np
                         x(j) = x(j) + vx(j) * dt
-                        y1New = CDbl(y(j) + vy(j) * dt)
+                        y1New = y(j) + vy(j) * dt
                         If y(j) < 0 And y1New > 0 Then Rev(j) = Rev(j) + 1  ' if crossed the line in positive y direction
                         y(j) = y1New
                         z(j) = z(j) + vz(j) * dt
@@ -808,7 +804,7 @@ Public Class PlanetForm
                     state(5) = ActiveSt
                     For j = inoip To nplanets Step np
                         x(j) = x(j) + vx(j) * dt
-                        y1New = CDbl(y(j) + vy(j) * dt)
+                        y1New = y(j) + vy(j) * dt
                         If y(j) < 0 And y1New > 0 Then Rev(j) = Rev(j) + 1  ' if crossed the line in positive y direction
                         y(j) = y1New
                         z(j) = z(j) + vz(j) * dt
@@ -1094,7 +1090,7 @@ Public Class PlanetForm
         x = x + dw
         rev4T.Location = New Point(x, dY) : rev4T.Size = New Size(61, 20)
 
-        ' Indicate that this BackgoundWorker can be canceled.
+        ' Indicate that this BackgroundWorker can be canceled.
         BackgroundWorkerpp1.WorkerReportsProgress = True
         BackgroundWorkerpp1.WorkerSupportsCancellation = True
         BackgroundWorkerpp2.WorkerReportsProgress = True
