@@ -140,12 +140,11 @@ Partial Public Class Planet1Form
         ' Each click starts the lowest-numbered idle worker and records it in rnp. While held, a
         ' click resumes instead. If all five are busy, nothing starts and rnp is unchanged.
         Dim i As Integer
-        Dim estr As String
 
         ' Resuming clears the hold. seccnt -2 discards the time spent paused, because the first
         ' two ticks after resuming only reset the counters.
         If holdst = StartSt Then
-            holdst = 0
+            holdst = Endst
 
             startAsyncButton.Text = "Start"
 
@@ -283,7 +282,7 @@ Partial Public Class Planet1Form
     End Sub
 
 
-    Private Sub EndSyncButton_Click(ByVal sender As System.Object, _
+    Private Sub endAsyncButton_Click(ByVal sender As System.Object, _
       ByVal e As System.EventArgs) Handles endAsyncButton.Click
 
         If holdst > Endst Then
@@ -338,22 +337,16 @@ Partial Public Class Planet1Form
 
         Dim backgroundWorkerp As ComponentModel.BackgroundWorker
 
-        Dim dxt, dyt, dzt, dxt0 As Double
+        Dim dxt, dyt, dzt As Double
 
         Dim i As Integer
         Dim j As Integer
         Dim jj As Integer
 
-        Dim sinphi, cosphi As Double
         Dim r As Double
         Dim r2 As Double
 
-        Dim nprocp1 As Integer
-        Dim x0cx As Double
-
         Dim currentsec As Integer
-
-        Dim nplanetsp1 As Integer
 
         Dim currentsec1 As Integer
 
@@ -549,7 +542,7 @@ Partial Public Class Planet1Form
 
             ' seccnt at or below 0 means timing was just reset, so the count so far covers a
             ' partial second and is thrown away.
-            If seccnt(1) <= Endst Then
+            If seccnt(1) <= 0 Then
                 itercnt(1) = 0
                 backgroundWorkerp.ReportProgress(0)
             Else
@@ -568,7 +561,7 @@ Partial Public Class Planet1Form
 
         ' holdst is StartSt only while held. Then the speed label is left alone and the button
         ' offers Restart.
-        If holdst = 0 Then
+        If holdst = Endst Then
             ResultLabelpp1.Text = e.ProgressPercentage.ToString()
         Else
             startAsyncButton.Text = "Restart"
@@ -594,8 +587,8 @@ Partial Public Class Planet1Form
         ' Negative numbers are raised to 0, and numbers above idim lowered to idim.
         n = Val(pl1T.Text)
 
-        If n < Endst Then
-            n = Endst
+        If n < 0 Then
+            n = 0
         End If
         If n > idim Then n = idim
 
@@ -616,8 +609,8 @@ Partial Public Class Planet1Form
 
         n = Val(pl2T.Text)
 
-        If n < Endst Then
-            n = Endst
+        If n < 0 Then
+            n = 0
         End If
         If n > idim Then n = idim
 
@@ -632,8 +625,8 @@ Partial Public Class Planet1Form
 
         n = Val(pl3T.Text)
 
-        If n < Endst Then
-            n = Endst
+        If n < 0 Then
+            n = 0
         End If
         If n > idim Then n = idim
 
@@ -648,8 +641,8 @@ Partial Public Class Planet1Form
 
         n = Val(pl4T.Text)
 
-        If n < Endst Then
-            n = Endst
+        If n < 0 Then
+            n = 0
         End If
         If n > idim Then n = idim
 
@@ -687,22 +680,17 @@ Partial Public Class Planet1Form
 
         Dim backgroundWorkerp As System.ComponentModel.BackgroundWorker
 
-        Dim dxt, dyt, dzt, dxt0 As Double
+        Dim dxt, dyt, dzt As Double
 
         Dim i As Integer
         Dim j As Integer
         Dim jj As Integer
 
-        Dim sinphi, cosphi As Double
         Dim r As Double
         Dim r2 As Double
 
 
-        Dim nprocp2 As Integer
-
         Dim currentsec As Integer
-        Dim x0cx As Double
-        Dim nplanetsp2 As Integer
 
 
         Dim currentsec1 As Integer
@@ -711,9 +699,8 @@ Partial Public Class Planet1Form
 
         currentsec = Second(Now())
 
-        nprocp2 = 1
         ' Offset into the stride lnp: helper k starts at index k-1.
-        i = nprocp2
+        i = 1
 
 100:
         If holdst = StartSt Then
@@ -847,21 +834,17 @@ Partial Public Class Planet1Form
 
         Dim backgroundWorkerp As System.ComponentModel.BackgroundWorker
 
-        Dim dxt, dyt, dzt, dxt0 As Double
+        Dim dxt, dyt, dzt As Double
 
         Dim i As Integer
         Dim j As Integer
         Dim jj As Integer
 
-        Dim sinphi, cosphi As Double
         Dim r As Double
         Dim r2 As Double
 
-        Dim nprocp3 As Integer
 
         Dim currentsec As Integer
-        Dim x0cx As Double
-        Dim nplanetsp3 As Integer
 
         Dim currentsec1 As Integer
 
@@ -870,9 +853,8 @@ Partial Public Class Planet1Form
 
         currentsec = Second(Now())
 
-        nprocp3 = 2
         ' Same polling scheme as helper 2; this share starts at index 2.
-        i = nprocp3
+        i = 2
 
 200:
         If holdst = StartSt Then
@@ -996,21 +978,17 @@ Partial Public Class Planet1Form
 
         Dim backgroundWorkerp As System.ComponentModel.BackgroundWorker
 
-        Dim dxt, dyt, dzt, dxt0 As Double
+        Dim dxt, dyt, dzt As Double
 
         Dim i As Integer
         Dim j As Integer
         Dim jj As Integer
 
-        Dim sinphi, cosphi As Double
         Dim r As Double
         Dim r2 As Double
 
-        Dim nprocp4 As Integer
 
         Dim currentsec As Integer
-        Dim x0cx As Double
-        Dim nplanetsp4 As Integer
 
         Dim currentsec1 As Integer
 
@@ -1018,9 +996,8 @@ Partial Public Class Planet1Form
 
         currentsec = Second(Now())
 
-        nprocp4 = 3
         ' Same polling scheme as helper 2; this share starts at index 3.
-        i = nprocp4
+        i = 3
 
 300:
 
@@ -1094,7 +1071,6 @@ Partial Public Class Planet1Form
         End If
 
 
-
         currentsec1 = Second(Now())
 
         If currentsec1 <> currentsec Then
@@ -1148,21 +1124,17 @@ Partial Public Class Planet1Form
         Dim term As Double
 
         Dim backgroundWorkerp As System.ComponentModel.BackgroundWorker
-        Dim dxt, dyt, dzt, dxt0 As Double
+        Dim dxt, dyt, dzt As Double
 
         Dim i As Integer
         Dim j As Integer
         Dim jj As Integer
 
-        Dim sinphi, cosphi As Double
         Dim r As Double
         Dim r2 As Double
-        Dim x0cx As Double
 
-        Dim nprocp5 As Integer
 
         Dim currentsec As Integer
-        Dim nplanetsp5 As Integer
 
         Dim currentsec1 As Integer
 
@@ -1171,9 +1143,8 @@ Partial Public Class Planet1Form
 
         currentsec = Second(Now())
 
-        nprocp5 = 4
         ' Same polling scheme as helper 2; this share starts at index 4.
-        i = nprocp5
+        i = 4
 
 400:
 
@@ -1301,20 +1272,18 @@ Partial Public Class Planet1Form
 
         Dim i As Integer
 
-        Dim d As Double
-
-        For i = Endst To idim
-            x(i) = Endst
-            y(i) = Endst
-            z(i) = Endst
-            vx(i) = Endst
-            vy(i) = Endst
-            vz(i) = Endst
-            ax(i) = Endst
-            ay(i) = Endst
-            az(i) = Endst
-            pl_itercnt(i) = Endst
-            Rev(i) = Endst
+        For i = 0 To idim
+            x(i) = 0
+            y(i) = 0
+            z(i) = 0
+            vx(i) = 0
+            vy(i) = 0
+            vz(i) = 0
+            ax(i) = 0
+            ay(i) = 0
+            az(i) = 0
+            pl_itercnt(i) = 0
+            Rev(i) = 0
         Next
 
         ' Body 0 is the central mass at the origin. Planets get mass 0, so they pull on neither
@@ -1327,7 +1296,7 @@ Partial Public Class Planet1Form
             ' Spacing is idim units: planet 1 at 1000, planet 2 at 1100, planet 10 at 1900.
             x(i) = 1000 + (i - 1) * idim
 
-            If x(i) <> Endst Then
+            If x(i) <> 0 Then
                 ' Circular orbit speed sqrt(M/r) with G = 1: planet 1 gets sqrt(1000/1000) = 1 and
                 ' planet 2 gets sqrt(1000/1100), about 0.953. One turn of planet 1 takes 2π·1000 ≈
                 ' 6283 time units, about 314,000 steps at dt 0.02.
@@ -1360,7 +1329,7 @@ Partial Public Class Planet1Form
                     estr = estr + Str(i) + " pl_itercnt(j) " + Str(pl_itercnt(i)) + " "
                 Next
 
-                errorc = Trace
+                errorc = 1
             End If
 
         Next
