@@ -61,15 +61,14 @@ Public Class PlanetPPForm
     ''' through CancelSt.
     ''' </summary>
     Sub Master()
-        Dim t As Double
         Dim Atxt As String
         Dim yy1, dx, dy, dz, rr As Double
-        Dim ip, ip1, iproc, kperf As Integer
+        Dim ip, ip1, iproc As Integer
         Dim Nproc As Single = 0 ' Number of processes to run
-        Dim jj, i As Integer
+        Dim jj As Integer
         Dim Ltime As Integer
         Dim asn As Double
-        ltime = Second(Now)
+        Ltime = Second(Now)
         jj = 0
         'master initials
         holdreq = 0
@@ -194,7 +193,7 @@ Public Class PlanetPPForm
                     ' computed from the same positions.
                     Do
                         Application.DoEvents()
-                    Loop While state(2) <> 0 Or state(3) <> 0 Or state(4) <> 0 Or state(5) <> 0
+                    Loop While state(2) <> StopSt Or state(3) <> StopSt Or state(4) <> StopSt Or state(5) <> StopSt
                 End If
                 'Start iteration of planet loop
                 If np > 1 Then state(2) = StartSt1
@@ -229,14 +228,14 @@ Public Class PlanetPPForm
                     ' is still writing positions, and Rev(1) is read at the top of the next pass.
                     Do
                         Application.DoEvents()
-                    Loop While state(2) <> 0 Or state(3) <> 0 Or state(4) <> 0 Or state(5) <> 0
+                    Loop While state(2) <> StopSt Or state(3) <> StopSt Or state(4) <> StopSt Or state(5) <> StopSt
                 End If
                 'Check if 1 second has expired
                 iproc = Second(Now)
                 ' Only the seconds field is compared, so the wrap from 59 to 0 still counts as a
                 ' tick.
-                If iproc <> ltime Then
-                    ltime = Second(Now)
+                If iproc <> Ltime Then
+                    Ltime = Second(Now)
                     seccnt(1) = seccnt(1) + 1
                     ' seccnt is reset to -1 (or -2 on Restart), so the first tick or ticks only
                     ' clear the count, dropping the partial second before them. Example: reset to
@@ -284,7 +283,7 @@ Public Class PlanetPPForm
             Next
         End If
     End Sub
-    Private Sub EndSyncButton_Click(ByVal sender As System.Object, _
+    Private Sub EndAsyncButton_Click(ByVal sender As System.Object, _
 ByVal e As System.EventArgs) Handles EndAsyncButton.Click
         Test()
         If errorc > 0 Then
@@ -327,12 +326,10 @@ ByVal e As System.EventArgs) Handles EndAsyncButton.Click
         Dim dx, dy, dz As Double
         Dim yy1 As Double
         Dim asn As Double
-        Dim i, ip, ip1, kperf As Integer
+        Dim ip, ip1, kperf As Integer
         Dim rr As Double
         Dim mypid As Integer
         Dim Lkperf As Integer
-        Dim worker As BackgroundWorker = CType(sender, _
-        BackgroundWorker)
         Lkperf = Second(Now)
 
 
@@ -416,12 +413,10 @@ ByVal e As System.EventArgs) Handles EndAsyncButton.Click
         Dim dx, dy, dz As Double
         Dim yy1 As Double
         Dim asn As Double
-        Dim i, ip, ip1, kperf As Integer
+        Dim ip, ip1, kperf As Integer
         Dim rr As Double
         Dim mypid As Integer
         Dim Lkperf As Integer
-        Dim worker As BackgroundWorker = CType(sender, _
-        BackgroundWorker)
         Lkperf = Second(Now)
 
 
@@ -498,12 +493,10 @@ ByVal e As System.EventArgs) Handles EndAsyncButton.Click
         Dim dx, dy, dz As Double
         Dim yy1 As Double
         Dim asn As Double
-        Dim i, ip, ip1, kperf As Integer
+        Dim ip, ip1, kperf As Integer
         Dim rr As Double
         Dim mypid As Integer
         Dim Lkperf As Integer
-        Dim worker As BackgroundWorker = CType(sender, _
-        BackgroundWorker)
         Lkperf = Second(Now)
 
 
@@ -579,12 +572,10 @@ ByVal e As System.EventArgs) Handles EndAsyncButton.Click
         Dim dx, dy, dz As Double
         Dim yy1 As Double
         Dim asn As Double
-        Dim i, ip, ip1, kperf As Integer
+        Dim ip, ip1, kperf As Integer
         Dim rr As Double
         Dim mypid As Integer
         Dim Lkperf As Integer
-        Dim worker As BackgroundWorker = CType(sender, _
-        BackgroundWorker)
         Lkperf = Second(Now)
 
 
@@ -659,11 +650,10 @@ ByVal e As System.EventArgs) Handles EndAsyncButton.Click
     ''' orbits.
     ''' </summary>
     Private Sub Init()
-        Dim s, ipl, i As Integer
-        Dim s1, s2, s0, vb, Atxt As String
+        Dim s, ipl As Integer
         ' Clears all 101 slots, not only the current planets, so nothing from a larger earlier run
         ' remains.
-        For s = 0 To 100
+        For s = 0 To idim
             x(s) = 0 : y(s) = 0 : z(s) = 0
             vx(s) = 0 : vy(s) = 0 : vz(s) = 0
             ax(s) = 0 : ay(s) = 0 : az(s) = 0
@@ -706,7 +696,7 @@ ByVal e As System.EventArgs) Handles EndAsyncButton.Click
         End If
     End Sub
     Private Sub Printa(ByVal xp() As Object, ByVal str1 As Object)
-        Dim at, a1 As String
+        Dim at As String
         Dim ip As Integer
         at = str1
         For ip = 0 To nplanets
@@ -715,7 +705,7 @@ ByVal e As System.EventArgs) Handles EndAsyncButton.Click
     End Sub
     Private Sub Assign(ByVal npreq)
 
-        Dim i, j As Integer
+        Dim i As Integer
         For i = 1 To npmax
             'Create processes
             If npreq >= i And np < i Then
@@ -766,10 +756,8 @@ ByVal e As System.EventArgs) Handles EndAsyncButton.Click
     End Sub
     Private Sub DisplayP()
 
-        Dim a1, a2 As String
-        Dim i, j As Integer
         Dim pl As Integer
-        Dim r, r1 As Double
+        Dim r As Double
         ' Performance labels stay unchanged while held.
         If holdreq = 0 Then
             Me.ResultLabelpp1.Text = perfs(1) : ResultLabelpp2.Text = perfs(2)
