@@ -102,7 +102,7 @@ Public Class PlanetSForm
     End Sub
 
     Private Sub Master()
-        Dim dddy, inv_dist2, inv_dist3, dist As Double
+        Dim yNew, dist2, m_over_dist3, dist As Double
         Dim str As String
         Dim ddx, ddy, ddz As Double
 
@@ -174,18 +174,16 @@ Loop1:
                     ddx = x(i) - x(j)
                     ddy = y(i) - y(j)
                     ddz = z(i) - z(j)
-                    ' This is the squared distance, not its inverse.
-                    inv_dist2 = (ddx * ddx + ddy * ddy + ddz * ddz)
-                    dist = Math.Sqrt(inv_dist2)
-                    ' The name is misleading: this holds m(j)/r³, so multiplying by a component
-                    ' difference gives that component of m(j)/r², with the gravitational constant
-                    ' taken as 1.
-                    inv_dist3 = m(j) / (inv_dist2 * dist)
+                    dist2 = (ddx * ddx + ddy * ddy + ddz * ddz)
+                    dist = Math.Sqrt(dist2)
+                    ' m(j)/r³: multiplied by a component difference it gives that component of
+                    ' m(j)/r², with the gravitational constant taken as 1.
+                    m_over_dist3 = m(j) / (dist2 * dist)
 
 
-                    ax(i) += inv_dist3 * ddx
-                    ay(i) += inv_dist3 * ddy
-                    az(i) += inv_dist3 * ddz
+                    ax(i) += m_over_dist3 * ddx
+                    ay(i) += m_over_dist3 * ddy
+                    az(i) += m_over_dist3 * ddz
 
 
                 End If
@@ -203,14 +201,14 @@ Loop1:
         For i = 0 To nplanets
             x(i) += vx(i) * dt
             ' The new y is kept apart so the old sign can still be compared.
-            dddy = y(i) + vy(i) * dt
+            yNew = y(i) + vy(i) * dt
             ' Both comparisons are strict, so the start at y = 0 does not count. The first
             ' increment comes after one full counterclockwise orbit.
-            If y(i) < 0 And dddy > 0 Then
+            If y(i) < 0 And yNew > 0 Then
                 Rev(i) = Rev(i) + 1
 
             End If
-            y(i) = dddy
+            y(i) = yNew
             z(i) += vz(i) * dt
             pl_itercnt(i) = pl_itercnt(i) + 1
         Next
@@ -257,7 +255,7 @@ Loop1:
     End Sub
 
 
-    Private Sub EndSyncButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles endAsyncButton.Click
+    Private Sub endAsyncButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles endAsyncButton.Click
         Test()
         ' When not running, End terminates the application. state(1) is 0 both before the first
         ' Start and after a cancelled run.
