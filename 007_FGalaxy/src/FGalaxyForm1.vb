@@ -1,8 +1,8 @@
 Public Class FGalaxyForm1
-    Public xstr(40) As Object
-    Public xend(40) As Object
-    Public ystr(40) As Object
-    Public yend(40) As Object
+    Public xstr(pictdim) As Object
+    Public xend(pictdim) As Object
+    Public ystr(pictdim) As Object
+    Public yend(pictdim) As Object
     Private Const pictdim As Integer = 40
     Private Const Maxpixels As Integer = 2000
     Public kl(2, 30) As Object
@@ -39,7 +39,7 @@ Public Class FGalaxyForm1
     Public flname As String
     Public state As Object
     Public buffersize As Integer
-    Public inputfile As Object
+    Public outputfile As Object
     Public Const trace As Integer = 0
     Private Const posmax As Integer = 50
     Private Const counttmax As Integer = 3500
@@ -55,7 +55,7 @@ Public Class FGalaxyForm1
         End
     End Sub
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FGalaxyForm1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         My.Forms.FGalaxyForm2.Visible = True
 
         xstr(0) = -3
@@ -84,16 +84,15 @@ Public Class FGalaxyForm1
     End Sub
     Sub Main()
         Dim colour As Color
-        Dim co As Double, lx As Double, x0 As Double, x1 As Double, x2 As Double
+        Dim co As Double, lx As Double, x0 As Double, x1 As Double
         Dim xa As Double, xb As Double, ya As Double, yb As Double, pic1 As Double
         Dim pic2 As Double, ly As Double, x3 As Double, x00 As Double, y1 As Double
-        Dim y0 As Double, terms As Integer, termsmax As Double, y2 As Double
+        Dim y0 As Double, terms As Integer, y2 As Double
         Dim dy As Double, dx As Double, yr As Double, yval As Double
         Dim stpp As Integer, i As Integer, xpnt As Integer
         Dim xval As Double, ycnt As Double, x5 As Double, y5 As Double
         Dim ystrt As Double, ystart As Integer, stp As Integer
         Dim ampl As Double
-        Dim g As Graphics
         Dim bm As Bitmap
         Dim progname As String = "Fractal Galaxies Demonstration"
 
@@ -263,7 +262,7 @@ Public Class FGalaxyForm1
         If Not saving Then Exit Sub
 
         ' The stream exists only when a file name was given, hence the early exit above.
-        inputfile.Close()
+        outputfile.Close()
         ButtonStart.Enabled = True
 
     End Sub
@@ -281,7 +280,7 @@ Public Class FGalaxyForm1
             If (xmax <> topdeck) Or (ymax <> topdeck) Then
                 My.Forms.FGalaxyForm2.PictureBox1.Width = topdeck : xmax = topdeck : My.Forms.FGalaxyForm2.PictureBox1.Height = topdeck : ymax = topdeck
 
-                My.Forms.FGalaxyForm2.Width = topdeck + 18 : My.Forms.FGalaxyForm2.Height = topdeck + pictdim
+                My.Forms.FGalaxyForm2.Width = topdeck + 18 : My.Forms.FGalaxyForm2.Height = topdeck + 40
 
                 My.Forms.FGalaxyForm2.Visible = False : Application.DoEvents()
 
@@ -336,7 +335,7 @@ Public Class FGalaxyForm1
     End Sub
     Sub SETSTANDARD()
         Dim mulfac As Long
-        Dim areax As Double, areay As Double, lx As Double, ly As Double
+        Dim lx As Double
         Dim xd0 As Double, xd1 As Double, yd0 As Double, yd1 As Double, area As Double
 
         mulfac = 10000000
@@ -374,7 +373,7 @@ Public Class FGalaxyForm1
         Me.Text = "SETSTANDARD" & Str(picture1) & Str(Int(xstr(picture1) * mulfac) / mulfac) & Str(Int(xend(picture1) * mulfac) / mulfac) & Str(Int(ystr(picture1) * mulfac) / mulfac) & Str(Int(yend(picture1) * mulfac) / mulfac) & "lx*ly" & Str(Int(lx * mulfac) / mulfac)
     End Sub
     Sub GetArgbcolor(ByVal ip As Integer, ByRef argbcolor As Color)
-        Dim ipointer As Integer, iprange As Integer, irange As Double
+        Dim ipointer As Integer, iprange As Integer
         Dim x As Double, x1 As Double, x2 As Double, factor As Double
         Dim j1 As Integer
         Dim j As Integer, nc As Integer
@@ -458,16 +457,12 @@ Public Class FGalaxyForm1
         newfile = System.IO.File.Create(filenm)
         newfile.Close()
         Application.DoEvents()
-        inputfile = System.IO.File.Open(filenm, System.IO.FileMode.Open)
-        Dim xbuffer(), ybuffer(), counterbuffer() As Byte
+        outputfile = System.IO.File.Open(filenm, System.IO.FileMode.Open)
 
         Dim width2 As Integer
-        Dim ystart As Long, xpos As Integer
-        Dim counter As Integer, xcount As Integer
-        Dim yhex As String, xhex As String
-        Dim cntr As Double
-        Dim b1 As Integer, b2 As Integer, y As Double
-        Dim i As Integer, maxy As Integer
+        Dim ystart As Long
+        Dim xcount As Integer
+        Dim yhex As String
 
         ystart = 0
         header(1) = 19778 ' this and the 66 are from the windows standard ("BM" characters in ascii)
@@ -499,7 +494,7 @@ Public Class FGalaxyForm1
             ' Words are written low byte first. Each value must be below 65536, or the Byte
             ' assignment overflows.
             buffer(0) = header(xcount) Mod 256 : buffer(1) = Int(header(xcount) / 256)
-            inputfile.Write(buffer, 0, buffersize)
+            outputfile.Write(buffer, 0, buffersize)
             Hex(header(xcount), yhex)
             pos = pos + 2
         Next xcount
@@ -530,7 +525,7 @@ Public Class FGalaxyForm1
         ' writes B,G and keeps R. Pixel two writes R1,B2, then G2,R2 below. Between calls ipnt is
         ' 0 or 1, the pixel's place in its pair.
         buffer(0) = var(0) : buffer(1) = var(1)
-        inputfile.Write(buffer, 0, buffersize)
+        outputfile.Write(buffer, 0, buffersize)
         If pos < posmax And 1 = 0 Then xhex = "" : Hex(b1, xhex)
 
         pos = pos + 2
@@ -544,7 +539,7 @@ Public Class FGalaxyForm1
             cntr = var(1) * 256 + var(0)
             b1 = cntr
             buffer(0) = b1 Mod 256 : buffer(1) = Int(b1 / 256)
-            inputfile.Write(buffer, 0, buffersize)
+            outputfile.Write(buffer, 0, buffersize)
 
             xhex = "" : If pos < posmax And 1 = 0 Then Hex(b1, xhex)
             pos = pos + 2
@@ -556,7 +551,7 @@ Public Class FGalaxyForm1
         ' 3*width+blank bytes.
         If testblank = 1 And blank >= 2 Then
             buffer(0) = 0 : buffer(1) = 0
-            inputfile.Write(buffer, 0, buffersize)
+            outputfile.Write(buffer, 0, buffersize)
             pos = pos + 2
         End If
 
