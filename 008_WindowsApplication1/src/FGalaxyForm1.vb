@@ -31,7 +31,7 @@ Public Class FGalaxyForm1
 
     Public statex As Object
     Public buffersize As Integer
-    Public inputfile As Object
+    Public outputfile As Object
     Public Const trace As Integer = 0
     Const posmax As Integer = 50
     Const counttmax As Integer = 3500
@@ -66,8 +66,7 @@ Public Class FGalaxyForm1
 
         GETScreen()
 
-        Dim delay As Integer = Val((TBpicture.Text))
-        picture1 = delay
+        picture1 = Val(TBpicture.Text)
         ' One row goes to this thread and up to three to the workers, so the count is held to
         ' 1..npmax.
         If TBnproc.Text > npmax Then TBnproc.Text = Str(npmax)
@@ -81,7 +80,7 @@ Public Class FGalaxyForm1
     End Sub
 
 
-    Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub FGalaxyForm1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         FGalaxyForm2.Visible = True
         FGalaxyForm3.Visible = True
         xstr(0) = -3
@@ -115,20 +114,14 @@ Public Class FGalaxyForm1
 
 
         Dim Amplitude As Double
-        Dim secondstest As Double
+        Dim mulfac As Double
         Dim ximage As Double, yimage As Double
         Dim zreal, zimag, z2real, z2imag, modu2 As Double
-        Dim p, cmin, cmax, cincr, ydiff, cdiff As Double
-        Dim xchr As Double, ychr, lstr, lend As Double
-        Dim old, nbeg, ntot, nstart, nxt, ifin, irmax As Integer
-        Dim i, j, k, k1, k2, imax, ifna, l, ipt, istr, iend, istep, ifn, intens As Integer
-        Dim counter As Integer
+        Dim k, ipt, istr, istep As Integer
         Dim argbcolor As Color
 
-        Dim red, green, blue As Double
+        Dim red As Double
         Dim test As Long
-        Dim nnr As Integer
-        Dim temp As Object
         Dim deltax As Double, deltay As Double
         Dim progname As String = "Fractal Galaxies Demonstration"
 
@@ -148,7 +141,7 @@ Public Class FGalaxyForm1
         swidth = FGalaxyForm2.PictureBox1.Width
         Text = "Main" & " Height" & Str(sheight) & " Width" & Str(swidth)
         Text = "Main" & " " & " stpp" & Str(istep) & " ymax" & Str(ymax) & " ystr" & Str(istr) & " xmax" & Str(xmax) & " picture" & Str(picture1)
-        Amplitude = Val((TBamplification.Text))
+        Amplitude = Val(TBamplification.Text)
         ' A new amplification value, or a pointer position with xp2 = 1 in a normal window, zooms
         ' around a centre. Any other case goes to SETSTANDARD, which uses the rectangle xp1..yp2.
         If (Amplitude <> Amplification) Or (xp1 <> 0 And xp2 = 1 And FGalaxyForm2.WindowState = FormWindowState.Normal) Then
@@ -178,19 +171,19 @@ Public Class FGalaxyForm1
             Else
                 ' xp1=pointer on graph at left coordinate
 
-                Dim itemp As Double
+                Dim lx As Double
 
-                itemp = xend(picture1) - xstr(picture1)
+                lx = xend(picture1) - xstr(picture1)
 
-                Dim itemp1 As Double
+                Dim ly As Double
 
-                itemp1 = yend(picture1) - ystr(picture1)
+                ly = yend(picture1) - ystr(picture1)
                 xp2 = 1
                 yp2 = 1
                 ' xp1 and yp1 are fractions (0..1) of the current window. With the window from
                 ' -2.8 to 1.8 and xp1 = 0.25, the centre is -1.65.
-                xcenter = xstr(picture1) + (xp1 / xp2) * itemp
-                ycenter = ystr(picture1) + (yp1 / yp2) * itemp1
+                xcenter = xstr(picture1) + (xp1 / xp2) * lx
+                ycenter = ystr(picture1) + (yp1 / yp2) * ly
                 deltax = xend(1) - xstr(1)
                 deltay = yend(1) - ystr(1)
                 If Amplitude > Amplification Then picture1 = picture1 + 1
@@ -229,12 +222,12 @@ Public Class FGalaxyForm1
         y0 = 0.27
         a1 = 0.9
         red = 0
-        secondstest = 10000000000.0
+        mulfac = 10000000000.0
         ' Values are cut to 10 decimals for display. Int floors, so negative values move down.
-        Text = "Main" & " dx" & Str(Int(dx * secondstest) / secondstest) & " dy" & Str(Int(dy * secondstest) / secondstest) & " xstr1" & Str(Int(xstr1 * secondstest) / secondstest) & " xend1" & Str(Int(xend1 * secondstest) / secondstest) & " ystr1" & Str(Int(ystr1 * secondstest) / secondstest) & " yend1" & Str(Int(yend1 * secondstest) / secondstest)
+        Text = "Main" & " dx" & Str(Int(dx * mulfac) / mulfac) & " dy" & Str(Int(dy * mulfac) / mulfac) & " xstr1" & Str(Int(xstr1 * mulfac) / mulfac) & " xend1" & Str(Int(xend1 * mulfac) / mulfac) & " ystr1" & Str(Int(ystr1 * mulfac) / mulfac) & " yend1" & Str(Int(yend1 * mulfac) / mulfac)
 
-        TBxcenter.Text = Int(xcenter * secondstest) / secondstest
-        TBycenter.Text = Int(ycenter * secondstest) / secondstest
+        TBxcenter.Text = Int(xcenter * mulfac) / mulfac
+        TBycenter.Text = Int(ycenter * mulfac) / mulfac
         Dim oldarea, newarea As Double
         oldarea = (xend(1) - xstr(1)) * (yend(1) - ystr(1))
         newarea = (xend(picture1) - xstr(picture1)) * (yend(picture1) - ystr(picture1))
@@ -247,7 +240,7 @@ Public Class FGalaxyForm1
 
         Dim npreq As Single
         npreq = TBnproc.Text
-        Assign(CSng(npreq))
+        Assign(npreq)
         TBnp.Text = Str(np)
 
 
@@ -387,28 +380,28 @@ getout:
         timer2 = DateAndTime.Timer
         TBtime.Text = Str(Int((timer2 - timer1) * 100) / 100)
 
-        Cancel(CSng(1))
+        Cancel(1)
         TBnp.Text = Str(np)
         If Not saving Then Exit Sub
-        ' inputfile is open only when a file name was given.
-        inputfile.Close()
+        ' outputfile is open only when a file name was given.
+        outputfile.Close()
         ButtonStart.Enabled = True
     End Sub
 
     Sub GETScreen()
         xmax = Val(FGalaxyForm2.PictureBox1.Width)
         ymax = Val(FGalaxyForm2.PictureBox1.Height)
-        Dim delay As Integer = Val((TBsize.Text))
+        Dim boxsize As Integer = Val(TBsize.Text)
         ' In a normal window the picture box is forced square at TBsize pixels. The form gets 18
-        ' extra pixels of width and pictdim extra pixels of height.
+        ' extra pixels of width and 40 extra pixels of height.
         If FGalaxyForm2.WindowState = FormWindowState.Normal Then
-            If xmax <> delay Or ymax <> delay Then
-                FGalaxyForm2.PictureBox1.Width = delay
-                xmax = delay
-                FGalaxyForm2.PictureBox1.Height = delay
-                ymax = delay
-                FGalaxyForm2.Width = delay + 18
-                FGalaxyForm2.Height = delay + pictdim
+            If xmax <> boxsize Or ymax <> boxsize Then
+                FGalaxyForm2.PictureBox1.Width = boxsize
+                xmax = boxsize
+                FGalaxyForm2.PictureBox1.Height = boxsize
+                ymax = boxsize
+                FGalaxyForm2.Width = boxsize + 18
+                FGalaxyForm2.Height = boxsize + 40
                 FGalaxyForm2.Visible = False
                 Application.DoEvents()
                 FGalaxyForm2.Visible = True
@@ -416,7 +409,7 @@ getout:
         End If
         ' Values above 1 become 1. With 1 the bitmap is shown after every batch of rows, with 0
         ' only at the end.
-        continuous = Val((TBcontinuous.Text))
+        continuous = Val(TBcontinuous.Text)
         If continuous > 1 Then
             continuous = 1
             TBcontinuous.Text = continuous
@@ -520,16 +513,12 @@ getout:
 
     End Sub
     Sub SETSTANDARD()
-        Dim newstr1 As String, newend1 As String
         Dim linxly As Double
 
         Dim product As Double
-        Dim deltax As Double, deltay As Double
-        Dim lx1y1 As Double, lx1y2 As Double, ly1x2 As Double, ly1y2 As Double
-        Dim itemp As Double, itemp1 As Double
-        Dim itemp2 As Double, itemp3 As Double
-        Dim ii As Double
-        Dim istep As Long = 10000000
+        Dim xd0 As Double, xd1 As Double
+        Dim yd0 As Double, yd1 As Double
+        Dim mulfac As Long = 10000000
         If xp2 = 1 Then
             xp1 = 0
             yp1 = 0
@@ -543,22 +532,22 @@ getout:
             yp2 = 1
         End If
 
-        itemp = xend(picture1) - xstr(picture1)
-        itemp2 = yend(picture1) - ystr(picture1)
+        xd0 = xend(picture1) - xstr(picture1)
+        yd0 = yend(picture1) - ystr(picture1)
 
 
-        itemp1 = xp2 - xp1
-        itemp3 = yp2 - yp1
-        product = itemp1 * itemp3
+        xd1 = xp2 - xp1
+        yd1 = yp2 - yp1
+        product = xd1 * yd1
         linxly = Math.Sqrt(product)
         ' The next window is the fraction xp1..xp2, yp1..yp2 of the current one. With 0.25..0.75
         ' on both axes, linxly is 0.5 and the middle half is kept.
-        xend(picture1 + 1) = xstr(picture1) + itemp * xp2
-        xstr(picture1 + 1) = xstr(picture1) + itemp * xp1
+        xend(picture1 + 1) = xstr(picture1) + xd0 * xp2
+        xstr(picture1 + 1) = xstr(picture1) + xd0 * xp1
 
-        yend(picture1 + 1) = ystr(picture1) + itemp2 * yp2
-        ystr(picture1 + 1) = ystr(picture1) + itemp2 * yp1
-        Text = "SETSTANDARD" & Str(picture1) & "xp1" & Str(Int(xp1 * istep) / istep) & "xp2" & Str(Int(xp2 * istep) / istep) & "yp1" & Str(Int(yp1 * istep) / istep) & "yp2" & Str(Int(yp2 * istep) / istep) & "lx*ly" & Str(Int(linxly * istep) / istep)
+        yend(picture1 + 1) = ystr(picture1) + yd0 * yp2
+        ystr(picture1 + 1) = ystr(picture1) + yd0 * yp1
+        Text = "SETSTANDARD" & Str(picture1) & "xp1" & Str(Int(xp1 * mulfac) / mulfac) & "xp2" & Str(Int(xp2 * mulfac) / mulfac) & "yp1" & Str(Int(yp1 * mulfac) / mulfac) & "yp2" & Str(Int(yp2 * mulfac) / mulfac) & "lx*ly" & Str(Int(linxly * mulfac) / mulfac)
 
         ' The picture advances only for a chosen rectangle, or for the first picture, and only if
         ' it is wider than 1/100 of the side. Otherwise Square reshapes the current picture.
@@ -576,14 +565,14 @@ getout:
         TByp2.Text = yp2
         Square(xstr(picture1), xend(picture1), ystr(picture1), yend(picture1))
 
-        Text = "SETSTANDARD" & Str(picture1) & Str(Int(xstr(picture1) * istep) / istep) & Str(Int(xend(picture1) * istep) / istep) & Str(Int(ystr(picture1) * istep) / istep) & Str(Int(yend(picture1) * istep) / istep) & "lx*ly" & Str(Int(linxly * istep) / istep)
+        Text = "SETSTANDARD" & Str(picture1) & Str(Int(xstr(picture1) * mulfac) / mulfac) & Str(Int(xend(picture1) * mulfac) / mulfac) & Str(Int(ystr(picture1) * mulfac) / mulfac) & Str(Int(yend(picture1) * mulfac) / mulfac) & "lx*ly" & Str(Int(linxly * mulfac) / mulfac)
 
     End Sub
     Sub GetArgbcolor(ByVal ip As Integer, ByRef argbcolor As Color)
 
-        Dim i As Integer, i1 As Integer
+        Dim i As Integer
         Dim interp As Double
-        Dim intens, red, green, blue, alpha As Single
+        Dim red, green, blue, alpha As Single
         Dim temp As Double
         Dim a As Double
         Dim iret(2) As Integer
@@ -638,7 +627,6 @@ getout:
         Dim area As Double
 
         Dim dx1 As Double, dy1 As Double
-        Dim area1 As Double
         Dim lx As Double, ly As Double
 
         rl_xp1 = xp1
@@ -665,7 +653,7 @@ getout:
 
         Dim aig As Double
         Dim flag(13) As Long
-        Dim ix, iend, i As Integer
+        Dim iend, i As Integer
         ' 26 bytes: a 14-byte file header plus a 12-byte core header (flag(8) = 12). The loop
         ' below writes it as 13 little-endian 16-bit words.
         Dim hdrlen As Integer = 54 - 28
@@ -690,7 +678,7 @@ getout:
         Application.DoEvents()
 
 
-        inputfile = System.IO.File.Open(filenm, IO.FileMode.Open)
+        outputfile = System.IO.File.Open(filenm, IO.FileMode.Open)
         Dim address As Long
 
         address = 0
@@ -731,8 +719,8 @@ getout:
 
             buffer(1) = Int(flag(i) / 256)
 
-            inputfile.Write(buffer, 0, buffersize)
-            Hex(CLng(flag(i)), text2)
+            outputfile.Write(buffer, 0, buffersize)
+            Hex(flag(i), text2)
             pos = pos + 2
         Next i
         ipnt = 0
@@ -740,7 +728,7 @@ getout:
     Sub BinaryFile(ByVal red As Object, ByVal green As Object, ByVal blue As Object)
 
         Dim text2 As String
-        Dim out1, out2 As Long
+        Dim out2 As Long
         Dim out11 As Integer
         Dim flag(3) As Long
         Dim buffer(buffersize - 1) As Byte
@@ -752,11 +740,11 @@ getout:
         var(ipnt + 2) = red
         buffer(0) = var(0)
         buffer(1) = var(1)
-        inputfile.Write(buffer, 0, buffersize)
+        outputfile.Write(buffer, 0, buffersize)
 
         If pos < posmax And False Then
             text2 = ""
-            Hex(CLng(out11), text2)
+            Hex(out11, text2)
         End If
 
 
@@ -773,10 +761,10 @@ getout:
             out11 = out2
             buffer(0) = var(0)
             buffer(1) = var(1)
-            inputfile.Write(buffer, 0, buffersize)
+            outputfile.Write(buffer, 0, buffersize)
             text2 = ""
             If pos < posmax And False Then
-                Hex(CLng(out11), text2)
+                Hex(out11, text2)
             End If
 
 
@@ -792,13 +780,13 @@ getout:
             out2 = 0
             If pos < posmax And False Then
                 text2 = ""
-                Hex(CLng(out2), text2)
+                Hex(out2, text2)
             End If
 
             buffer(0) = out11 Mod 256
             buffer(1) = Int(out11 / 256)
 
-            inputfile.Write(buffer, 0, buffersize)
+            outputfile.Write(buffer, 0, buffersize)
             pos = pos + 2
         End If
 
@@ -812,7 +800,6 @@ getout:
         Dim c1 As String
         Dim i As Integer
         Dim temp(8)
-        Dim d As Integer
         Dim test As Integer
         Dim b As String
 
@@ -852,13 +839,11 @@ getout:
     ''' index 3/bmp2 and 4/bmp3.
     ''' </summary>
     Private Sub BackgroundWorker1_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
-        Dim worker As System.ComponentModel.BackgroundWorker = sender
-        Dim i1 As Integer
 
         Dim argbcolor As Color
 
-        Dim dist As Integer
-        Dim xym, radv, z2real2, z2imag2, zreal2, zimag2 As Double, ipt As Integer
+        Dim k As Integer
+        Dim ximage, radv, z2real2, z2imag2, zreal2, zimag2 As Double, ipt As Integer
         Do
             ' Moving to ActiveSt first stops the same row from being started twice.
             If state(2) = StartSt Then
@@ -869,25 +854,25 @@ getout:
                 Dim i2 As Integer
                 For i2 = 0 To xmax - 1
 
-                    xym = xstr1 + i2 * dx
+                    ximage = xstr1 + i2 * dx
                     radv = ystr1 + ipt * dy
 
-                    z2real2 = xym
+                    z2real2 = ximage
                     z2imag2 = radv
 
-                    dist = 0
+                    k = 0
                     nnout(2) = i2
 Set_colour:
-                    dist = dist + 1
+                    k = k + 1
                     zreal2 = z2real2 * z2real2 * (1 - a1 * z2imag2) - z2imag2 * z2imag2 * (1 - a1 * z2real2) + x0
                     zimag2 = 2 * z2imag2 * z2real2 + y0
                     z2real2 = zreal2
                     z2imag2 = zimag2
                     radv = z2real2 * z2real2 + z2imag2 * z2imag2
-                    If radv < 20 And dist <= counttmax Then GoTo Set_colour
+                    If radv < 20 And k <= counttmax Then GoTo Set_colour
 
-                    GetArgbcolor(dist, argbcolor)
-                    If dist > countmax Then countmax = dist
+                    GetArgbcolor(k, argbcolor)
+                    If k > countmax Then countmax = k
 
                     bmp1.SetPixel(i2, 0, argbcolor)
 
@@ -905,14 +890,12 @@ Set_colour:
     End Sub
 
     Private Sub BackgroundWorker2_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker2.DoWork
-        Dim worker As System.ComponentModel.BackgroundWorker = sender
-        Dim i1 As Integer
 
         Dim argbcolor As Color
 
-        Dim dist As Integer
+        Dim k As Integer
         Dim radv, zreal2, zimag2 As Double, ipt As Integer
-        Dim xym, z2real2, z2imag2 As Double
+        Dim ximage, z2real2, z2imag2 As Double
         Do
             If state(3) = StartSt Then
                 state(3) = ActiveSt
@@ -922,25 +905,25 @@ Set_colour:
                 Dim i2 As Integer
                 For i2 = 0 To xmax - 1
 
-                    xym = xstr1 + i2 * dx
+                    ximage = xstr1 + i2 * dx
                     radv = ystr1 + ipt * dy
 
-                    z2real2 = xym
+                    z2real2 = ximage
                     z2imag2 = radv
 
-                    dist = 0
+                    k = 0
                     nnout(3) = i2
 Set_colour:
-                    dist = dist + 1
+                    k = k + 1
                     zreal2 = z2real2 * z2real2 * (1 - a1 * z2imag2) - z2imag2 * z2imag2 * (1 - a1 * z2real2) + x0
                     zimag2 = 2 * z2imag2 * z2real2 + y0
                     z2real2 = zreal2
                     z2imag2 = zimag2
                     radv = z2real2 * z2real2 + z2imag2 * z2imag2
-                    If radv < 20 And dist <= counttmax Then GoTo Set_colour
+                    If radv < 20 And k <= counttmax Then GoTo Set_colour
 
-                    GetArgbcolor(dist, argbcolor)
-                    If dist > countmax Then countmax = dist
+                    GetArgbcolor(k, argbcolor)
+                    If k > countmax Then countmax = k
                     bmp2.SetPixel(i2, 0, argbcolor)
 
 
@@ -957,13 +940,11 @@ Set_colour:
     End Sub
 
     Private Sub BackgroundWorker3_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker3.DoWork
-        Dim worker As System.ComponentModel.BackgroundWorker = sender
-        Dim i1 As Integer
 
         Dim argbcolor As Color
 
-        Dim dist As Integer
-        Dim xym, radv, zreal2, zimag2 As Double, ipt As Integer
+        Dim k As Integer
+        Dim ximage, radv, zreal2, zimag2 As Double, ipt As Integer
         Dim z2real2, z2imag2 As Double
         Do
             If state(4) = StartSt Then
@@ -974,25 +955,25 @@ Set_colour:
                 Dim i2 As Integer
                 For i2 = 0 To xmax - 1
 
-                    xym = xstr1 + i2 * dx
+                    ximage = xstr1 + i2 * dx
                     radv = ystr1 + ipt * dy
 
-                    z2real2 = xym
+                    z2real2 = ximage
                     z2imag2 = radv
 
-                    dist = 0
+                    k = 0
                     nnout(4) = i2
 Set_colour:
-                    dist = dist + 1
+                    k = k + 1
                     zreal2 = z2real2 * z2real2 * (1 - a1 * z2imag2) - z2imag2 * z2imag2 * (1 - a1 * z2real2) + x0
                     zimag2 = 2 * z2imag2 * z2real2 + y0
                     z2real2 = zreal2
                     z2imag2 = zimag2
                     radv = z2real2 * z2real2 + z2imag2 * z2imag2
-                    If radv < 20 And dist <= counttmax Then GoTo Set_colour
+                    If radv < 20 And k <= counttmax Then GoTo Set_colour
 
-                    GetArgbcolor(dist, argbcolor)
-                    If dist > countmax Then countmax = dist
+                    GetArgbcolor(k, argbcolor)
+                    If k > countmax Then countmax = k
                     bmp3.SetPixel(i2, 0, argbcolor)
 
 

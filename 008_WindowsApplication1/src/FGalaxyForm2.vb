@@ -7,16 +7,12 @@ Public Class FGalaxyForm2
     ''' <summary>
     ''' Val turns non-numeric text in TBpicture into 0 instead of raising an error.
     ''' </summary>
-    Private Sub Picture_mousedoubleclick() Handles PictureBox1.MouseDoubleClick
+    Private Sub PictureBox1_MouseDoubleClick() Handles PictureBox1.MouseDoubleClick
 
 
         Dim p1 As Long
         p1 = Val(FGalaxyForm1.TBpicture.Text)
         FGalaxyForm1.picture1 = p1
-
-        Dim x As Double
-
-        x = 1000000
 
         If FGalaxyForm1.statex > 1 Then  'ignore the first time on plotting after start up
 
@@ -27,15 +23,15 @@ Public Class FGalaxyForm2
 
     End Sub
 
-    Private Sub Form_mousedoubleclick() Handles PictureBox1.DoubleClick
+    Private Sub PictureBox1_DoubleClick() Handles PictureBox1.DoubleClick
 
     End Sub
 
-    Private Sub Form_mousedown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox1.MouseDown
+    Private Sub PictureBox1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox1.MouseDown
 
         Dim x As Integer
         Dim y As Integer
-        Dim k As Long
+        Dim mulfac As Long
         Dim i As Double
         Dim j As Double
 
@@ -92,15 +88,13 @@ Public Class FGalaxyForm2
 
         End If
 
-        k = 1000000
+        mulfac = 1000000
 
         ' Truncates to six decimals, e.g. 0.3333333 shows as 0.333333.
-        FGalaxyForm1.TBxp1.Text = Int(FGalaxyForm1.xp1 * k) / k
-        FGalaxyForm1.TByp1.Text = Int(FGalaxyForm1.yp1 * k) / k
-        FGalaxyForm1.TBxp2.Text = Int(FGalaxyForm1.xp2 * k) / k
-        FGalaxyForm1.TByp2.Text = Int(FGalaxyForm1.yp2 * k) / k
-
-        k = 1000000
+        FGalaxyForm1.TBxp1.Text = Int(FGalaxyForm1.xp1 * mulfac) / mulfac
+        FGalaxyForm1.TByp1.Text = Int(FGalaxyForm1.yp1 * mulfac) / mulfac
+        FGalaxyForm1.TBxp2.Text = Int(FGalaxyForm1.xp2 * mulfac) / mulfac
+        FGalaxyForm1.TByp2.Text = Int(FGalaxyForm1.yp2 * mulfac) / mulfac
 
     End Sub
 End Class
