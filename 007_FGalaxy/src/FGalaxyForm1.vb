@@ -88,7 +88,7 @@ Public Class FGalaxyForm1
         Dim xa As Double, xb As Double, ya As Double, yb As Double, pic1 As Double
         Dim pic2 As Double, ly As Double, x3 As Double, x00 As Double, y1 As Double
         Dim y0 As Double, terms As Integer, y2 As Double
-        Dim dy As Double, dx As Double, yr As Double, yval As Double
+        Dim dy As Double, dx As Double, mulfac As Double, yval As Double
         Dim stpp As Integer, i As Integer, xpnt As Integer
         Dim xval As Double, ycnt As Double, x5 As Double, y5 As Double
         Dim ystrt As Double, ystart As Integer, stp As Integer
@@ -180,10 +180,10 @@ Public Class FGalaxyForm1
         yval = 0.27
         pic1 = 0.9
         pic2 = 0
-        yr = 10000000000.0#
-        Me.Text = "Main dx" & Str(Int(dx * yr) / yr) & " dy" & Str(Int(dy * yr) / yr) & " xstr1" & Str(Int(xb * yr) / yr) & " xend1" & Str(Int(xa * yr) / yr) & " ystr1" & Str(Int(yb * yr) / yr) & " yend1" & Str(Int(ya * yr) / yr)
-        TBxcenter.Text = (Int(xcenter * yr)) / yr
-        TBycenter.Text = (Int(ycenter * yr)) / yr
+        mulfac = 10000000000.0#
+        Me.Text = "Main dx" & Str(Int(dx * mulfac) / mulfac) & " dy" & Str(Int(dy * mulfac) / mulfac) & " xstr1" & Str(Int(xb * mulfac) / mulfac) & " xend1" & Str(Int(xa * mulfac) / mulfac) & " ystr1" & Str(Int(yb * mulfac) / mulfac) & " yend1" & Str(Int(ya * mulfac) / mulfac)
+        TBxcenter.Text = (Int(xcenter * mulfac)) / mulfac
+        TBycenter.Text = (Int(ycenter * mulfac)) / mulfac
         x5 = (xend(1) - xstr(1)) * (yend(1) - ystr(1))
         x00 = (xend(picture1) - xstr(picture1)) * (yend(picture1) - ystr(picture1))
         Amplification_old = Amplification
@@ -270,17 +270,17 @@ Public Class FGalaxyForm1
         xmax = Val(My.Forms.FGalaxyForm2.PictureBox1.Width)
         ymax = Val(My.Forms.FGalaxyForm2.PictureBox1.Height)
 
-        Dim topdeck As Integer
+        Dim boxsize As Integer
 
-        topdeck = Val(TBsize.Text)
+        boxsize = Val(TBsize.Text)
 
         If My.Forms.FGalaxyForm2.WindowState = FormWindowState.Normal Then
             ' Only in normal window state is the box forced to TBsize square. Otherwise xmax and
             ' ymax follow the box's current size.
-            If (xmax <> topdeck) Or (ymax <> topdeck) Then
-                My.Forms.FGalaxyForm2.PictureBox1.Width = topdeck : xmax = topdeck : My.Forms.FGalaxyForm2.PictureBox1.Height = topdeck : ymax = topdeck
+            If (xmax <> boxsize) Or (ymax <> boxsize) Then
+                My.Forms.FGalaxyForm2.PictureBox1.Width = boxsize : xmax = boxsize : My.Forms.FGalaxyForm2.PictureBox1.Height = boxsize : ymax = boxsize
 
-                My.Forms.FGalaxyForm2.Width = topdeck + 18 : My.Forms.FGalaxyForm2.Height = topdeck + 40
+                My.Forms.FGalaxyForm2.Width = boxsize + 18 : My.Forms.FGalaxyForm2.Height = boxsize + 40
 
                 My.Forms.FGalaxyForm2.Visible = False : Application.DoEvents()
 
