@@ -106,7 +106,7 @@ Public Class Form1
         TArray_Logic.Text = Tstr
     End Sub
 
-    Private Sub Tfrontback_TextClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Tfrontback.Click
+    Private Sub Tfrontback_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Tfrontback.Click
         Dim Tstr As Object = Tfrontback.Text
         If Tstr = 1 Then
             Tstr = 0

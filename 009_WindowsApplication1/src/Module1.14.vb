@@ -192,11 +192,9 @@ Partial Module Module1
         Dim product As Long
         ' The carry into column shift + 2 reaches lin1 + lin2 + 1, which must not exceed ardim.
         Dim d2(ardim) As Long
-        Dim dummy As Long
         Dim debug As Integer = 0
         Dim prodlow As Long
         Dim prodhigh As Long
-        Dim j As Integer
         Dim k3 As Integer
         Dim sgn1 As Long
         Dim sgn2 As Long

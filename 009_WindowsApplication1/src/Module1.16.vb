@@ -94,7 +94,7 @@ Partial Module Module1
 
         Dim smask As String, schar As String = "", nmask As Integer
         Dim ls, dmask, p, j, idn, f As Integer
-        Dim x, y, z2, tens As Double, z As String = "                    "
+        Dim tens As Double, z As String = "                    "
         Dim restchar As String = "000000000", restfpt As String
         Dim bug As Integer = 0
         Dim saves = inx

@@ -7,7 +7,7 @@ Partial Module Module1
     ''' </summary>
     Public Sub Add_array(ByVal in1() As Object, ByVal lin1 As Object, ByVal in2() As Object, ByVal lin2 As Object, ByVal padd() As Object, ByRef dladd As Object)
         'Returns polynomial padd[1..dladd] which is sum of polynomials in1[1..lin1] and in2[1..lin2]
-        Dim a, b, c, d As Object
+        Dim a, b, d As Object
         Dim in1_cpy(100), in2_cpy(100), add_cpy(100), carry, tmp1, tmp2, sgn1, sgn2, sgnc, p, q, r, s As Object
         Dim k As Integer
         Dim trc
@@ -86,11 +86,11 @@ Partial Module Module1
     End Sub
     Public Sub Add_C_Int_array(ByVal in1() As Long, ByVal lin1 As Integer, ByVal in2 As Long, ByVal padd() As Long, ByRef dladd As Integer)
         'Returns polynomial padd[1..dladd] which is sum of polynomial in1[1..lin1] and the number in2
-        Dim a, b, c, d As Integer
+        Dim a, c, d As Integer
         Dim in1_cpy(100) As Long
         Dim in2_cpy As Long
         Dim add_cpy(100) As Long
-        Dim carry, tmp1, sgn1, sgn2, sgnc, p, q, r, s As Object
+        Dim carry, tmp1, sgn1, sgn2, sgnc, r, s As Object
         Dim tmp2 As Integer
         Dim k As Integer
         Dim trc
@@ -165,7 +165,7 @@ Partial Module Module1
         Dim in1_cpy(100) As Long
         Dim in2_cpy(100) As Long
         Dim add_cpy(100) As Long
-        Dim carry, tmp1, tmp2, sgn1, sgn2, sgnc, p, q, r, s As Object
+        Dim carry, tmp1, tmp2, sgn1, sgn2, sgnc, r, s As Object
         Dim k As Integer
         Dim trc
 

@@ -13,7 +13,7 @@ Partial Module Module1
         'OUTPUT PARAMETERS: long out(), Integer lout,ierr
         'Convert character string to unlimited precision array 
         'must be GLOBAL " t10=10^digl, digl divides nmax number of decimals per elemen,ierr >0 if error"
-        Dim i, orign, lens As Integer
+        Dim i, orign As Integer
         Dim sa As String
         Dim it As Long
         ' At most 100 groups fit.
@@ -70,7 +70,7 @@ Partial Module Module1
         'OUTPUT PARAMETERS: long out(), Integer lout,ierr
         'Convert character string to unlimited precision array 
         'must be GLOBAL " t10=10^digl, digl divides nmax number of decimals per elemen,ierr >0 if error"
-        Dim i, orign, lens As Integer
+        Dim i, orign As Integer
         Dim sa As String
         Dim it As Int64
         Dim k(100) As Int64
@@ -246,7 +246,7 @@ Partial Module Module1
     Public Sub Convert_FP_Int_Array(ByVal tempin As Double, ByRef in1() As Int64, ByRef lin1 As Integer) 'convert double tempin to integer array in1
         Dim stemp As String
         Dim strim As Integer
-        Dim i, ln5, ierr As Integer
+        Dim ln5, ierr As Integer
         Dim z As String
         Dim sign As Integer 'sign of tempin
         Dim expo As Integer
@@ -347,7 +347,7 @@ Partial Module Module1
     Public Sub Convert_FP_Array(ByVal tempin As Object, ByRef in1() As Object, ByRef lin1 As Object)  'covert double tempin to array in1
         Dim stemp As String
         Dim strim As Integer
-        Dim i, ln5, ierr As Integer
+        Dim ln5, ierr As Integer
         Dim z As String
         Dim sign As Integer 'sign of tempin
         Dim expo As Integer
