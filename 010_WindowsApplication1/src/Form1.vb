@@ -6,15 +6,14 @@
 Public Class Form1
     'Array as Function
     Private Sub MulButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MulButton.Click
-        Dim ix As Integer : Dim leni As Integer : Dim il As Integer : Dim lenj As Integer, iread As Integer, l As Integer
-        Dim add As Long : Dim neg As Integer : Dim i As Single : Dim j As Integer
-        Dim ncycli As Double
+        Dim leni As Integer : Dim l As Integer
+        Dim i As Single
         Dim cycles As Single : Dim k As Integer
         Dim lenai As Integer : Dim lenaj As Integer : Dim n9 As Integer
         Dim uni1, uni2 As Object
         Dim in10(100), in11(100), in100(100) As Object
         Dim in1(100), in2(100), in3(100), in4(100), in5(100), in6(100), inb(100) As Long
-        Dim temp As String : Dim ctemp As String : Dim uout As String : Dim uout1 As String
+        Dim temp As String : Dim uout As String : Dim uout1 As String
         temp = "" : uout = "" : uout1 = ""
         ' Val reads only the leading number, so "100x" gives 100 and an empty box gives 0. With 0,
         ' or a negative value, the For loop below runs no passes.
@@ -115,9 +114,8 @@ Public Class Form1
         Limask.Text = Imask
     End Sub
     Private Sub DivButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DivButton.Click
-        Dim ix As Integer : Dim lenaj As Integer, iread As Integer, l As Integer
-        Dim add As Long : Dim neg As Integer : Dim i As Single
-        Dim ncycli As Double
+        Dim lenaj As Integer, l As Integer
+        Dim i As Single
         Dim cycles As Single : Dim k As Integer
         Dim lenai As Integer : Dim lenb As Integer : Dim lenr As Integer : Dim n9 As Integer
         Dim uni1, uni2 As Object
@@ -184,9 +182,8 @@ Public Class Form1
         End If
     End Sub
     Private Sub SqrButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SqrButton.Click
-        Dim ix As Integer : Dim leni As Integer : Dim il As Integer : Dim lenj As Integer, iread As Integer, l As Integer
-        Dim add As Long : Dim neg As Integer : Dim i As Single
-        Dim ncycli As Double
+        Dim leni As Integer : Dim lenj As Integer, l As Integer
+        Dim i As Single
         Dim cycles As Single : Dim k As Integer
         Dim lenai As Integer : Dim uni1, uni2 As Object : Dim lena As Integer : Dim lensa As Integer : Dim n9 As Integer
         Dim in1v(100), in2v(100), in3v(100), insav(100), insbv(100) As Object
@@ -227,9 +224,9 @@ Public Class Form1
         TLc2.Text = Lcs
     End Sub
     Private Sub ModExpButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ModExpButton.Click
-        Dim ix As Integer : Dim leni As Integer : Dim il As Integer : Dim lenj As Integer, iread As Integer, l As Integer
-        Dim add As Long : Dim neg As Integer : Dim i As Integer
-        Dim ncycli As Double : Dim cycles As Integer : Dim k As Integer
+        Dim leni As Integer : Dim il As Integer
+        Dim neg As Integer
+        Dim cycles As Integer : Dim k As Integer
         Dim lenai As Integer : Dim lenaj As Integer : Dim lenb As Integer : Dim lenr As Integer : Dim lenc As Integer : Dim n13 As Integer
         Dim uni1, uni2 As Object
         Dim in1v(100), in2v(100), in3v(100), in4v(100), in5v(100), inwv(100), inwkv(100) As Object
@@ -237,10 +234,9 @@ Public Class Form1
         Dim in1(100), in2(100), in3(100), in4(100), in5(100), inw(100), inwk(100) As Long
         Dim inb(100), inr(100), inc(100), ind(100), inz(100) As Long
         Dim temp As String : Dim uout As String, temp1 As String, temp2 As String
-        Dim loop1 As Integer : Dim nop As Integer : Dim nrem As Integer : Dim nncylo As Integer : Dim leninw As Integer : Dim leninz As Integer
+        Dim nrem As Integer : Dim leninw As Integer : Dim leninz As Integer
         Dim nncyli As Integer : Dim lennz As Integer, inbit As Integer
         uout = "" : temp = "" : temp1 = "" : temp2 = ""
-        Dim uin As String : Dim uin1 As String
         cycles = Val(TModExppar1.Text) : k = Val(Tint.Text)
         lenr = 0 : neg = 0 : nrem = 0 : lenai = 0
         Tn3.Text = "" : Tn4.Text = "" : Tn5.Text = ""
@@ -302,16 +298,16 @@ Public Class Form1
         TLc3.Text = Str(inbit)
     End Sub
     Private Sub GprimeButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GprimeButton.Click
-        Dim ix As Integer : Dim leni As Integer : Dim il As Integer : Dim lenj As Integer, iread As Integer, l As Integer
-        Dim add As Long : Dim neg As Integer : Dim i As Single
-        Dim ncycli As Integer : Dim cycles As Single : Dim k As Integer
+        Dim il As Integer : Dim lenj As Integer
+        Dim i As Single
+        Dim cycles As Single : Dim k As Integer
         Dim lenai As Integer : Dim lenb As Integer : Dim lenr As Integer : Dim n13 As Integer
         Dim uni1, uni2 As Object
         Dim in1(100), in2(100), in3(100), in4(100), in5(100), in6(100), in7(100) As Long
         Dim in1R(100), in2R(100), in3R(100), in4R(100) As Object
         Dim temp As String : Dim temp1 As String : Dim uout As String
         temp = "" : temp1 = "" : uout = ""
-        Dim uin As String : Dim uin1 As String : Dim goodprime As String
+        Dim uin As String : Dim uin1 As String
         cycles = Val(Tgprimepar1.Text) : k = Val(Tint.Text)
         uin = Tn6.Text : uin1 = Tn7.Text
         Tn4.Text = "" : Tn5.Text = ""
@@ -356,11 +352,10 @@ Public Class Form1
         TLc4.Text = Lcp  ' least common prime number output
     End Sub
     Private Sub FermatButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FermatButton.Click
-        Dim ix As Integer : Dim leni As Integer : Dim il As Integer : Dim lenj As Integer, iread As Integer, l As Integer
-        Dim add As Long : Dim neg As Integer : Dim i As Integer
-        Dim ncycli As Double
+        Dim leni As Integer : Dim il As Integer : Dim lenj As Integer
+        Dim i As Integer
         Dim cycles As Integer : Dim k As Integer
-        Dim lenai As Integer : Dim lenf As Integer : Dim incylo As Integer : Dim n13 As Integer
+        Dim lenai As Integer : Dim incylo As Integer : Dim n13 As Integer
         Dim uni1, uni2 As Object
         Dim in1(100), in2(100), in3(100), in4(100), in5(100) As Long : Dim inf1(100) As Long : Dim inf2(100) As Long
         Dim in1v(100), in2v(100), in3v(100), inf1v(100), inf2v(100) As Object
@@ -455,7 +450,7 @@ L0:     TestIpower = xx
     ''' A click on the G Prime cycle box always resets it to 1. A value below 1 first loads a preset
     ''' n6 and n7 pair, and lower values load longer numbers.
     ''' </summary>
-    Private Sub Tgprimepar1_TextClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Tgprimepar1.Click
+    Private Sub Tgprimepar1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Tgprimepar1.Click
         Dim N As Integer : N = Val(Tgprimepar1.Text)
         If N < 1 Then
             Select Case N
@@ -506,10 +501,9 @@ L0:     TestIpower = xx
             mc = Len(Tn7.Text) : If digl > 0 And mc > 0 Then jtn = Int((mc - 1) / digl) + 1 : Tnn7.Text = jtn
         End If
     End Sub
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AddButton.Click
-        Dim ix As Integer : Dim lenm As Integer : Dim il As Integer : Dim lenj As Integer, iread As Integer, l As Integer
-        Dim add As Long : Dim neg As Integer : Dim i As Single
-        Dim ncycli As Double
+    Private Sub AddButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AddButton.Click
+        Dim lenm As Integer : Dim lenj As Integer, l As Integer
+        Dim i As Single
         Dim cycles As Single : Dim k As Integer
         Dim lenai As Integer : Dim uni1, uni2 As Object : Dim n9 As Integer
         Dim in1(100), in2(100), in3(100), in4(100), in5(100), in6(100), in7(100) As Long
@@ -547,9 +541,8 @@ L0:     TestIpower = xx
         tfmt = "##.#####" : USINGX(total, tfmt, uout) : If k = 0 Then Taddpar2.Text = uout Else Taddpar3.Text = uout
     End Sub
     Private Sub SubButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SubButton.Click
-        Dim ix As Integer : Dim lenm As Integer : Dim il As Integer : Dim lenj As Integer, iread As Integer, l As Integer
-        Dim add As Long : Dim neg As Integer : Dim i As Single
-        Dim ncycli As Double
+        Dim lenm As Integer : Dim lenj As Integer, l As Integer
+        Dim i As Single
         Dim cycles As Single : Dim k As Integer
         Dim lenai As Integer : Dim uni1, uni2 As Object : Dim n9 As Integer
         Dim in1(100), in2(100), in3(100), in4(100), in5(100), in6(100), in7(100) As Long

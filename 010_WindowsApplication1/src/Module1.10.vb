@@ -8,7 +8,7 @@ Partial Module Module1
     Public Sub Sqr_array_25(ByVal pin() As Object, ByVal lin As Object, ByVal rem2() As Object, ByRef lrem2 As Object, ByVal prest() As Object, ByRef lrest As Object)
         Dim i, lr1, lp5, lp6, lq, flag, sr As Integer
         Dim p5(100), p6(100), rem1(100), quot(100) As Object
-        Dim [rem], temp, temp2 As Object
+        Dim [rem], temp As Object
         Dim cond As Object
         temp = 0
         [rem] = 0
@@ -198,7 +198,7 @@ Partial Module Module1
     Public Sub Sqr_Int_array_25(ByVal pin() As Long, ByVal lin As Integer, ByVal rem2() As Long, ByRef lrem2 As Integer, ByVal prest() As Long, ByRef lrest As Integer)
         Dim i, lr1, lp5, lp6, lq, flag, sr As Integer
         Dim p5(100), p6(100), rem1(100), quot(100) As Long
-        Dim [rem], temp, temp2 As Object
+        Dim [rem], temp As Object
         Dim cond As Object
         temp = 0
         [rem] = 0

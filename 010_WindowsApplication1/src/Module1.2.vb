@@ -228,7 +228,7 @@ Partial Module Module1
         '
         '       ON ENTRY
         '       l is strin length of ain
-        Dim alfa, temp As String
+        Dim alfa As String
         Dim k5 As Integer, temp1 As Long
         Dim nout As Integer
         Dim out1(ardim) As Object
@@ -288,7 +288,7 @@ Partial Module Module1
         '
         '       ON ENTRY
         '       l is strin length of ain
-        Dim alfa, temp As String
+        Dim alfa As String
         Dim k5 As Integer, temp1 As Long
         Dim out1(ardim) As Long
         Dim samo As String = "                                 "
@@ -473,7 +473,6 @@ out:
         Dim sig As Integer
 
         Dim lchar, ilchar, lz As Integer
-        Dim ierror As Object
         Dim zero As String
         Dim te As Object, flchar As String, newerr As Integer, trase As Integer = 0
         zero = "000000000000000"

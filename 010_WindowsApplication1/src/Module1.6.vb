@@ -6,7 +6,6 @@ Partial Module Module1
     ''' remainder to out2. a1 limits lin1 to 100 digits.
     ''' </summary>
     Sub Div_2_Int_array(ByVal in1() As Long, ByVal lin1 As Integer, ByVal out1() As Long, ByRef lout1 As Integer, ByVal out2() As Long, ByRef lout2 As Integer)
-        Dim c As Long
         Dim b As Long
         Dim a As Long
         Dim a1() As Long

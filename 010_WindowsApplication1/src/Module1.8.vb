@@ -398,7 +398,7 @@ Partial Module Module1
     ''' </summary>
     Sub Mul_array_old(ByVal p1() As Object, ByVal lp1 As Object, ByVal p2() As Object, ByVal lp2 As Object, ByVal out1() As Object, ByRef lout1 As Object)
 
-        Dim a As Int64, i As Object, j As Integer, n As Object, carry As Int64
+        Dim i As Object, j As Integer, n As Object, carry As Int64
         Dim garb(ardim) As Object
         Dim garb1 As Int64, garb2 As Int64
         Dim pp1 As Integer

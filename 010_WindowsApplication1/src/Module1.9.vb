@@ -118,7 +118,7 @@ Partial Module Module1
 
         Dim temp1() As Int64 = New Int64(100) {}
 
-        Dim diver, tem2, temp, temp3 As Int64
+        Dim diver, temp As Int64
 
         Dim tem_cond As Int64, tem_cond2 As Int64, pflag As Integer, i, j As Integer
 
@@ -196,9 +196,9 @@ Partial Module Module1
 
         Dim q0 As Int64, min, max As Integer, temp1() As Int64 = New Int64(100) {}, buf_sign As Integer
 
-        Dim temp, q1, q2, q3, error1 As Int64, tem1, tem2 As Int64
+        Dim temp, q1, error1 As Int64, tem1, tem2 As Int64
 
-        Dim pflag As Integer, i, j As Integer
+        Dim i, j As Integer
         Dim debug As Integer = 0
         buf_sign = 1 ' In this version the numbers must be positive
         Imask = ""
@@ -274,11 +274,11 @@ Partial Module Module1
     ''' </summary>
     Sub Mul_C_Int_array(ByVal p1() As Int64, ByVal lp1 As Integer, ByVal p2 As Int64, ByVal out1() As Int64, ByRef lout1 As Integer)
 
-        Dim q0 As Int64, min, max As Integer, min1 As Integer, temp1() As Int64 = New Int64(100) {}, buf_sign As Integer
+        Dim q0 As Int64, min, max As Integer, min1 As Integer, temp1() As Int64 = New Int64(100) {}
 
-        Dim temp, q1, q2, q3, error1 As Int64, tem1, tem2
+        Dim temp, q1, q2, error1 As Int64, tem1, tem2
 
-        Dim pflag As Integer, i, j As Integer
+        Dim pflag As Integer, i As Integer
         Dim debug As Integer = 0
 
         pflag = 1 ' When pflag=1 the sign is positive, else negative
@@ -354,7 +354,7 @@ Partial Module Module1
 
         '  Multiply by 2, the entry is a vector, process the entire array assume it is normalized
 
-        Dim q0, min, max, temp1(ardim) As Object, temp, q1, q2, q3, error1, buf_sign, tem1
+        Dim min, max, temp1(ardim) As Object, q1, q2, error1
         Dim debug As Object
 
         debug = 0
@@ -397,7 +397,7 @@ Partial Module Module1
 
         '  Multiply by 2, the entry is a vector, process the entire array assume it is normalized
 
-        Dim q0, min, max As Object, temp1(ardim) As Int64, temp, q1, q2, q3, error1, buf_sign, tem1
+        Dim min, max As Object, temp1(ardim) As Int64, q1, q2, error1
         Dim debug As Object
 
         debug = 0
@@ -503,11 +503,11 @@ Partial Module Module1
     Sub Sqr_array(ByVal pin() As Object, ByVal lin As Object, ByVal out2() As Object, ByRef lout2 As Object, ByVal prest() As Object, ByRef lrest As Object)
 
 
-        Dim q0 As Object, min As Integer, max As Integer, temp1(ardim) As Object
-        Dim temp2(ardim) As Object, diverse() As Object, temp_out(ardim) As Object
-        Dim error_out(ardim) As Object, i As Integer, temp, q1, q2, q3, error1, Lex As Object, Lex_tem As Object, cond As Object
+        Dim min As Integer, max As Integer, temp1(ardim) As Object
+        Dim temp2(ardim) As Object, temp_out(ardim) As Object
+        Dim error_out(ardim) As Object, i As Integer, Lex As Object, Lex_tem As Object, cond As Object
         Dim cond3 As Object, cond4 As Object
-        Dim j_sq As Integer, max_sq As Integer, min_rem As Integer, buf_sign As Object
+        Dim j_sq As Integer, max_sq As Integer, min_rem As Integer
         Dim pflag As Object
         Dim debug As Integer = 0
         pflag = 1
