@@ -140,7 +140,7 @@ Public Class Form1
     ''' End stops the whole process at once; running workers are not cancelled first and no
     ''' RunWorkerCompleted handler runs.
     ''' </summary>
-    Private Sub EndSyncButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EndAsyncButton.Click
+    Private Sub EndAsyncButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EndAsyncButton.Click
         End
     End Sub
     ' ============================================================================================================
@@ -216,7 +216,7 @@ Dowork:
                 ' This is the average rate over completed intervals: 500 passes over 4 intervals
                 ' gives 125. totalp is Integer, so the Double quotient is rounded on assignment:
                 ' 25 over 2 gives 12.5, stored as 12.
-                totalp(1) = (CType(itercnt(1), Double) / seccnt(1))
+                totalp(1) = itercnt(1) / seccnt(1)
                 ' ProgressPercentage carries the rate itself, not a percentage.
                 worker.ReportProgress(totalp(1))
             End If
@@ -310,7 +310,7 @@ Dowork:
                 itercnt(2) = 0
                 worker.ReportProgress(0)
             Else
-                totalp(2) = (CType(itercnt(2), Double) / seccnt(2))
+                totalp(2) = itercnt(2) / seccnt(2)
                 worker.ReportProgress(totalp(2))
             End If
 
@@ -392,7 +392,7 @@ Dowork:
                 itercnt(3) = 0
                 worker.ReportProgress(0)
             Else
-                totalp(3) = (CType(itercnt(3), Double) / seccnt(3))
+                totalp(3) = itercnt(3) / seccnt(3)
                 worker.ReportProgress(totalp(3))
             End If
 
@@ -473,7 +473,7 @@ Dowork:
                 itercnt(4) = 0
                 worker.ReportProgress(0)
             Else
-                totalp(4) = (CType(itercnt(4), Double) / seccnt(4))
+                totalp(4) = itercnt(4) / seccnt(4)
                 worker.ReportProgress(totalp(4))
             End If
 
@@ -518,13 +518,13 @@ Dowork:
         Dim i, j As Integer
         For i = 0 To 10
             For j = 0 To 10
-                y1(i, j) = CType(i + 1, Double) / CType(j + 1, Double)
+                y1(i, j) = (i + 1) / (j + 1)
                 z1(i, j) = 3.14 / (y1(i, j))
-                y2(i, j) = CType(i + 1, Double) / CType(j + 1, Double)
+                y2(i, j) = (i + 1) / (j + 1)
                 z2(i, j) = 3.14 / (y2(i, j))
-                y3(i, j) = CType(i + 1, Double) / CType(j + 1, Double)
+                y3(i, j) = (i + 1) / (j + 1)
                 z3(i, j) = 3.14 / (y3(i, j))
-                y4(i, j) = CType(i + 1, Double) / CType(j + 1, Double)
+                y4(i, j) = (i + 1) / (j + 1)
                 z4(i, j) = 3.14 / (y4(i, j))
             Next j
         Next i
