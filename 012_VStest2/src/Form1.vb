@@ -62,15 +62,15 @@ Public Class Form1
             BackgroundWorkerpp1.RunWorkerAsync()
             npreq = 1
             ProcTpp1.Text = 1
-        ElseIf Not (BackgroundWorkerpp2.IsBusy = True) Then
+        ElseIf Not (BackgroundWorkerpp2.IsBusy) Then
             BackgroundWorkerpp2.RunWorkerAsync()
             npreq = 2
             ProcTpp2.Text = 2
-        ElseIf Not (BackgroundWorkerpp3.IsBusy = True) Then
+        ElseIf Not (BackgroundWorkerpp3.IsBusy) Then
             BackgroundWorkerpp3.RunWorkerAsync()
             npreq = 3
             ProcTpp3.Text = 3
-        ElseIf Not (BackgroundWorkerpp4.IsBusy = True) Then
+        ElseIf Not (BackgroundWorkerpp4.IsBusy) Then
             BackgroundWorkerpp4.RunWorkerAsync()
             npreq = 4
             ProcTpp4.Text = 4
@@ -121,7 +121,7 @@ Public Class Form1
 
     End Sub
 
-    Private Sub EndSyncButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles EndAsyncButton.Click
+    Private Sub EndAsyncButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles EndAsyncButton.Click
 
         ' Setting -1 makes worker 1 stop one worker per round and then end the process. With no
         ' workers requested, the process ends at once.
@@ -141,7 +141,7 @@ Public Class Form1
         StateTpp5.Text = state(5)
     End Sub
 
-    Private Sub backgroundWorker1_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorkerpp1.DoWork
+    Private Sub backgroundWorkerpp1_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorkerpp1.DoWork
 
         Dim ii As Integer
         Dim iiter As Integer
@@ -215,19 +215,19 @@ Public Class Form1
             ' Releases workers 2 to np for one round; each runs its slice once and sets its state
             ' back to 0.
             If np > 1 Then
-                state(2) = 1
+                state(2) = StartSt
             End If
 
             If np > 2 Then
-                state(3) = 1
+                state(3) = StartSt
             End If
 
             If np > 3 Then
-                state(4) = 1
+                state(4) = StartSt
             End If
 
             If np > 4 Then
-                state(5) = 1
+                state(5) = StartSt
             End If
 
             If (np > 0) Then
@@ -246,20 +246,20 @@ Public Class Form1
             ' Spins until every released worker has finished its slice, which makes each round a
             ' barrier. Iterations are counted per round, so the slowest slice sets the pace.
             If np > 1 Then
-                Do While state(2) <> 0
+                Do While state(2) <> StopSt
                 Loop
             End If
             If np > 2 Then
-                Do While state(3) <> 0
+                Do While state(3) <> StopSt
                 Loop
             End If
 
             If np > 3 Then
-                Do While state(4) <> 0
+                Do While state(4) <> StopSt
                 Loop
             End If
             If (np > 4) Then
-                Do While state(5) <> 0
+                Do While state(5) <> StopSt
                 Loop
             End If
 
@@ -341,7 +341,7 @@ Public Class Form1
 
             ' Runs only when worker 1 has released this slot; otherwise the loop spins, checking
             ' only for cancel and the second boundary.
-            If (state(2) = 1) Then
+            If (state(2) = StartSt) Then
 
                 itercnt(2) = itercnt(2) + 1
                 For ivalue = 1 To loadd
@@ -353,7 +353,7 @@ Public Class Form1
                     Next
                 Next
 
-                state(2) = 0
+                state(2) = StopSt
 
             End If
 
@@ -423,7 +423,7 @@ Public Class Form1
 
         Do
 
-            If (state(3) = 1) Then
+            If (state(3) = StartSt) Then
 
                 itercnt(3) = itercnt(3) + 1
 
@@ -436,7 +436,7 @@ Public Class Form1
                     Next
                 Next
 
-                state(3) = 0
+                state(3) = StopSt
 
             End If
 
@@ -502,7 +502,7 @@ Public Class Form1
         Do
 
 
-            If (state(4) = 1) Then
+            If (state(4) = StartSt) Then
                 itercnt(4) = itercnt(4) + 1
 
                 For ivalue = 1 To loadd
@@ -515,7 +515,7 @@ Public Class Form1
                     Next
                 Next
 
-                state(4) = 0
+                state(4) = StopSt
 
             End If
 
@@ -579,7 +579,7 @@ Public Class Form1
 
         Do
 
-            If (state(5) = 1) Then
+            If (state(5) = StartSt) Then
                 itercnt(5) = itercnt(5) + 1
                 For ivalue = 1 To loadd
 
@@ -591,7 +591,7 @@ Public Class Form1
                     Next
                 Next
 
-                state(5) = 0
+                state(5) = StopSt
 
             End If
 
