@@ -119,7 +119,7 @@ Partial Module Module1
         Application.DoEvents()
 
         ' Hidden while the loops call DoEvents, so a click cannot start Main again. It is shown
-        ' only at asdasd.
+        ' only at ShowStart.
         Form1.ButtonStart.Visible = False
         GCD_array_test = 0
         GCD_array_test2 = 0
@@ -416,20 +416,20 @@ Partial Module Module1
 
 
                                 ' nn = 99 stops the whole run after copying the Geta parameters
-                                ' into Form1. The jump to asdasd still shows the Start button
+                                ' into Form1. The jump to ShowStart still shows the Start button
                                 ' again.
                                 If nn = 99 Then
                                     Form1.Tpar12.Text = Getapar1
 
                                     Form1.Tpar22.Text = Getapar2
 
-                                    GoTo asdasd
+                                    GoTo ShowStart
                                 End If
 
                                 If nn > 0 Then
-                                    ' Any other positive nn ends the run; asdasd shows the Start
+                                    ' Any other positive nn ends the run; ShowStart shows the Start
                                     ' button again.
-                                    GoTo asdasd
+                                    GoTo ShowStart
                                 End If
 
                                 Array_Asci(hh1, rg1, strrsd)
@@ -588,11 +588,11 @@ Partial Module Module1
                                     Form1.Tpar21.Text = GCDpar2
                                 End If
 
-                                GoTo asdasd
+                                GoTo ShowStart
                             End If
 
                             If nn > 0 Then
-                                GoTo asdasd
+                                GoTo ShowStart
                             End If
                             Array_Asci(ckq, rckq, strkp)
                             If j1 = 1 Then
@@ -656,7 +656,7 @@ NextE1:
 
         End If
 
-asdasd:
+ShowStart:
         Form1.ButtonStart.Visible = True
 
     End Sub
