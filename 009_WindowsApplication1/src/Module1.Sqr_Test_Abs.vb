@@ -25,7 +25,7 @@ Partial Module Module1
         Dim ia2 As Object
         Dim quot As Object()
         Dim imid, p5, rem2 As Object()
-        Dim t1, t2, t3, Loop_Renamed As Object
+        Dim t1, t2, t3 As Object
         Dim MAXL As Integer
 
         ReDim quot(ardim)
@@ -42,7 +42,6 @@ Partial Module Module1
         t1 = 0
         t2 = 0
         t3 = 0
-        Loop_Renamed = 0
 
         ' Root digit count: lin = 5 gives Int(3.0) = 3, lin = 4 gives Int(2.5) = 2.
         Lmid = Int(lin / 2 + 0.5)
