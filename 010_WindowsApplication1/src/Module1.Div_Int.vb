@@ -7,16 +7,16 @@ Partial Module Module1
         Dim in2(100) As Object
         Dim tmp(100) As Object
         Dim tmp1, tmp2 As Object
-        Dim ind_Renamed, lrem, tmp3, lquot1, pcy As Integer
+        Dim ind, lrem, tmp3, lquot1, pcy As Integer
         Dim iSgn1, iSgn As Integer
         Dim a As Integer
-        Dim c_Renamed As String
+        Dim c As String
         Dim t1, t2, trial, t4 As Object
 
         ' The trace blocks below run only when this is 1.
-        ind_Renamed = 0
+        ind = 0
         a = 0
-        c_Renamed = ""
+        c = ""
 
         Lcd = 0
         pcy = 0
@@ -53,9 +53,9 @@ Partial Module Module1
         lrest = lin1
         tmp3 = lin1 - ldiv1
         lquot1 = tmp3
-        If ind_Renamed = 1 Then
-            Array_Asci(in2, lrem, c_Renamed)
-            Array_Asci(div1, ldiv1, c_Renamed)
+        If ind = 1 Then
+            Array_Asci(in2, lrem, c)
+            Array_Asci(div1, ldiv1, c)
         End If
         If frontback_test = 1 Then
             ' A lowest divisor digit above pow means the array is not in this base, so the
@@ -166,10 +166,10 @@ Partial Module Module1
 
                 If lquot1 = 1 Then t4 = t4 + 0.0001
 
-                If ind_Renamed = 1 Then
+                If ind = 1 Then
                 End If
 
-                If ind_Renamed = 1 Then
+                If ind = 1 Then
                 End If
 
                 If (iSgn1 = 1) Then
@@ -177,17 +177,17 @@ Partial Module Module1
                     out1(lquot1) = out1(lquot1) + Int(t4)
                 End If
 
-                If ind_Renamed = 1 Then
-                    Array_Asci(out1, tmp3, c_Renamed)
+                If ind = 1 Then
+                    Array_Asci(out1, tmp3, c)
                 End If
 
                 ' The divisor is multiplied by the whole quotient found so far, not just the new
                 ' digit.
                 Mul_array(div1, ldiv1, out1, tmp3, tmp, pcy)
 
-                If ind_Renamed = 1 Then
-                    Array_Asci(in2, lrem, c_Renamed)
-                    Array_Asci(tmp, pcy, c_Renamed)
+                If ind = 1 Then
+                    Array_Asci(in2, lrem, c)
+                    Array_Asci(tmp, pcy, c)
                 End If
 
                 ' The subtraction is always from the full dividend. Each remainder is therefore
@@ -195,7 +195,7 @@ Partial Module Module1
                 ' into the next pass instead of piling up.
                 Sub_array(in2, lrem, tmp, pcy, rest, lrest)
 
-                If ind_Renamed = 1 Then
+                If ind = 1 Then
                     Print_array("Div_array " & Str(Lcd) & " rest ", rest, lrest + 1)
 
                 End If
@@ -208,11 +208,11 @@ Partial Module Module1
 
         End If
 
-        If ind_Renamed = 1 Then
+        If ind = 1 Then
             Print_array("Div_array " & Str(tmp3) & " out1 ", out1, tmp3)
         End If
 
-        If (ind_Renamed = 1) Then
+        If (ind = 1) Then
             Print_array("Div_array " & Str(lrest) & " rest ", rest, lrest)
         End If
 
@@ -231,11 +231,11 @@ Partial Module Module1
             ' The quotient is multiplied by the divisor, the remainder is added, and the sum is
             ' compared digit by digit with the dividend.
             Mul_array(out1, tmp3, div1, ldiv1, tmp, pcy)
-            If (ind_Renamed = 1) Then
+            If (ind = 1) Then
                 Print_array("Div_array FBT mul" & Str(pcy) & " p5 ", tmp, pcy)
             End If
             Add_array(tmp, pcy, rest, lrest, tmp, pcy)
-            If (ind_Renamed = 1) Then
+            If (ind = 1) Then
                 Print_array("Div_array FBT add" & Str(pcy) & " p5 ", tmp, pcy)
             End If
 
@@ -283,20 +283,20 @@ Partial Module Module1
         Dim i2(100) As Long
         Dim i3(100) As Long
         Dim i4 As Integer
-        Dim ind_Renamed, lrem, lquot1, pcy As Integer
+        Dim ind, lrem, lquot1, pcy As Integer
         Dim iSgn1, iSgn As Integer
-        Dim c_Renamed As String
+        Dim c As String
 
-        ind_Renamed = 0
-        c_Renamed = ""
+        ind = 0
+        c = ""
 
         Lcd = 0
         pcy = 0
         iSgn = 1
         '   find signs and remove them for the meantime
-        If ind_Renamed = 1 Then
-            Array_Int_Asci(in1, lin1, c_Renamed)
-            Array_Int_Asci(div1, ldiv1, c_Renamed)
+        If ind = 1 Then
+            Array_Int_Asci(in1, lin1, c)
+            Array_Int_Asci(div1, ldiv1, c)
         End If
         tmp1 = in1(lin1)
         tmp2 = div1(ldiv1)
@@ -398,28 +398,28 @@ Partial Module Module1
                 End If
                 '   round up calculations for situation trial=0.whatever
                 If lquot1 = 1 Then tmp5 = tmp5 + 0.0001
-                If ind_Renamed = 1 Then
+                If ind = 1 Then
                 End If
-                If ind_Renamed = 1 Then
+                If ind = 1 Then
                 End If
                 ' The signed estimate goes in through Add_Int_array, which carries a digit of pow or
                 ' more and takes a negative one back off the quotient.
                 Dim dig(100) As Long
                 dig(lquot1) = iSgn1 * Int(tmp5)
                 Add_Int_array(i1, tmp6, dig, lquot1, i1, tmp6)
-                If ind_Renamed = 1 Then
-                    Array_Int_Asci(i1, tmp6, c_Renamed)
+                If ind = 1 Then
+                    Array_Int_Asci(i1, tmp6, c)
                 End If
                 Mul_Int_array(div1, ldiv1, i1, tmp6, i3, pcy)
-                If ind_Renamed = 1 Then
-                    Array_Int_Asci(in1, lin1, c_Renamed)
-                    Array_Int_Asci(i3, pcy, c_Renamed)
+                If ind = 1 Then
+                    Array_Int_Asci(in1, lin1, c)
+                    Array_Int_Asci(i3, pcy, c)
                 End If
                 ' The subtraction is from the full dividend in in1 each time, so earlier wrong
                 ' digits show up in the new remainder.
                 Sub_Int_array(in1, lin1, i3, pcy, i2, lrem)
-                If ind_Renamed = 1 Then
-                    Array_Int_Asci(i2, lrem, c_Renamed)
+                If ind = 1 Then
+                    Array_Int_Asci(i2, lrem, c)
                 End If
                 lquot1 = lquot1 - 1
             Loop Until Math.Abs(trial) < 1 Or lquot1 = 0
@@ -451,19 +451,19 @@ Partial Module Module1
         lrest = lrem
         quot(lquot) *= iSgn
         If tmp1 < 0 Then rest(lrest) = -rest(lrest)
-        If ind_Renamed = 1 Then
+        If ind = 1 Then
             Print_Int_array("Div_Int_array " & Str(tmp6) & " out1 ", i1, tmp6)
         End If
-        If ind_Renamed = 1 Then
+        If ind = 1 Then
             Print_Int_array("Div_Int_array " & Str(lrest) & " rest ", rest, lrest)
         End If
         If frontback_test = 1 Then '   backwards test   (remainder doesn't need to be checkend)
             Mul_Int_array(quot, lquot, div1, ldiv1, i3, pcy)
-            If ind_Renamed = 1 Then
+            If ind = 1 Then
                 Print_Int_array("Div_Int_array FBT mul" & Str(pcy) & " p5 ", i3, pcy)
             End If
             Add_Int_array(i3, pcy, rest, lrest, i3, pcy)
-            If ind_Renamed = 1 Then
+            If ind = 1 Then
                 Print_Int_array("Div_Int_array FBT add" & Str(pcy) & " p5 ", i3, pcy)
             End If
             '   check arrary contents
