@@ -94,7 +94,6 @@ Public Class FGalaxyForm1
         Dim ystrt As Double, ystart As Integer, stp As Integer
         Dim ampl As Double
         Dim bm As Bitmap
-        Dim progname As String = "Fractal Galaxies Demonstration"
 
         ' While a file is written Start is off, and a double-click on the picture, which calls Main
         ' directly, is refused as well.

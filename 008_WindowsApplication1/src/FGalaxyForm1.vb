@@ -123,7 +123,6 @@ Public Class FGalaxyForm1
         Dim red As Double
         Dim test As Long
         Dim deltax As Double, deltay As Double
-        Dim progname As String = "Fractal Galaxies Demonstration"
 
         ' While a file is written Start is off, and a double-click on the picture, which calls Main
         ' directly, is refused as well.
@@ -730,7 +729,6 @@ getout:
         Dim text2 As String
         Dim out2 As Long
         Dim out11 As Integer
-        Dim flag(3) As Long
         Dim buffer(buffersize - 1) As Byte
 
         ' Pixels go out blue, green, red. Only two bytes are written per call, so one byte may

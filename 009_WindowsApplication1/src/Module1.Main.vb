@@ -64,14 +64,10 @@ Partial Module Module1
         Dim i As Object
         Dim fab As Object
 
-        Dim ultopslvpf(10) As Single
-        Dim fact(100) As Object
         Dim nspp1p2(100) As Object
         Dim korney(100) As Object
         Dim nmjzx(100) As Object
         Dim yy1(100) As Object
-        Dim nx(100) As Object
-        Dim ny(100) As Object
         Dim nk(100) As Object
         Dim xx1(100) As Object
         Dim xx2(100) As Object

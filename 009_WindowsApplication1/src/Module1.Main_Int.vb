@@ -17,9 +17,8 @@ Partial Module Module1
         Dim dda_length, np1_length, ddia_length, ddai_length, x0_length As Int32
         Dim ibase_length, ymod_length As Int32
 
-        Dim Q(10) As Single
-        Dim m1t(100), m2t(100), p1(100) As Int64
-        Dim x0(100), mx(100), nx(100), seed(100), Nk(100), p(100), yp(100), dda(100) As Int64
+        Dim m2t(100), p1(100) As Int64
+        Dim x0(100), mx(100), Nk(100), p(100), yp(100), dda(100) As Int64
         Dim ymod(100), ibase(100), pn(100), m1(100), np1(100), ddia(100), ddai(100), dmod(100), r1(100), dmod1(100) As Int64
 
         Dim mp_asci As String = "", pm1_asci As String = "", pm2_asci As String = "", n_asci As String = ""

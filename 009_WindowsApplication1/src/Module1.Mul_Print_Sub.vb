@@ -404,7 +404,6 @@ Partial Module Module1
         Dim i1 As Integer
         Dim p2temp(ardim) As Object
         Dim debug As Object = 0
-        Dim k3 As Object = 1
 
         ' This copies all ardim + 1 blocks, so p2 must have at least that many. The negation is
         ' made on the copy, which leaves p2 unchanged.
@@ -425,7 +424,6 @@ Partial Module Module1
         Dim i1 As Integer
         Dim p2temp(ardim) As Long
         Dim debug As Object = 0
-        Dim k3 As Object = 1
 
         ' p2 must hold at least ardim + 1 blocks, and only the copy is negated.
         For i1 = 0 To ardim : p2temp(i1) = p2(i1) : Next

@@ -4,7 +4,7 @@ Partial Module Module1
     ''' index 0 is never read, and the result is flipped when both are negative.
     ''' </summary>
     Function Test_array(ByVal p1() As Object, ByVal lp1 As Object, ByVal p2() As Object, ByVal lp2 As Object)
-        Dim s1 = 1, s2 = 1, si = 1
+        Dim s1 = 1, s2 = 1
         If p1(lp1) < 0 Then s1 = -1
         If p2(lp2) < 0 Then s2 = -1
         If s1 = 1 And s2 = -1 Then
@@ -39,7 +39,7 @@ Partial Module Module1
     End Function
 
     Function Test_Int_array(ByVal p1() As Long, ByVal lp1 As Integer, ByVal p2() As Long, ByVal lp2 As Integer)
-        Dim s1 = 1, s2 = 1, si = 1
+        Dim s1 = 1, s2 = 1
         If p1(lp1) < 0 Then s1 = -1
         If p2(lp2) < 0 Then s2 = -1
         If s1 = 1 And s2 = -1 Then

@@ -12,7 +12,7 @@ Public Class Form1
         Dim lenai As Integer : Dim lenaj As Integer : Dim n9 As Integer
         Dim uni1, uni2 As Object
         Dim in10(100), in11(100), in100(100) As Object
-        Dim in1(100), in2(100), in3(100), in4(100), in5(100), in6(100), inb(100) As Long
+        Dim in1(100), in2(100), in3(100) As Long
         Dim temp As String : Dim uout As String : Dim uout1 As String
         temp = "" : uout = "" : uout1 = ""
         ' Val reads only the leading number, so "100x" gives 100 and an empty box gives 0. With 0,
@@ -120,7 +120,7 @@ Public Class Form1
         Dim lenai As Integer : Dim lenb As Integer : Dim lenr As Integer : Dim n9 As Integer
         Dim uni1, uni2 As Object
         Dim in2v(100), in1v(100), inbv(100), in6v(100) As Object
-        Dim in1(100), inb(100), in2(100), in3(100), in6(100), in7(100) As Long
+        Dim in1(100), inb(100), in2(100), in6(100) As Long
         Dim temp, tempq, tempr, tempm As String : Dim ctemp As String : Dim uout As String
         uout = "" : ctemp = "" : tempq = "" : tempr = "" : temp = "" : tempm = ""
         cycles = Val(Tdivpar1.Text)
@@ -187,7 +187,7 @@ Public Class Form1
         Dim cycles As Single : Dim k As Integer
         Dim lenai As Integer : Dim uni1, uni2 As Object : Dim lena As Integer : Dim lensa As Integer : Dim n9 As Integer
         Dim in1v(100), in2v(100), in3v(100), insav(100), insbv(100) As Object
-        Dim in1(100), in2(100), in3(100), in4(100), in5(100), insa(100), insb(100) As Long
+        Dim in1(100), in2(100), in3(100), insa(100), insb(100) As Long
         Dim temp As String : Dim ctemp As String : Dim uout As String : Dim tempc As String : Dim tempa As String
         Dim tempb As String
         uout = "" : temp = "" : tempc = "" : tempa = "" : tempb = "" : ctemp = ""
@@ -230,9 +230,9 @@ Public Class Form1
         Dim lenai As Integer : Dim lenaj As Integer : Dim lenb As Integer : Dim lenr As Integer : Dim lenc As Integer : Dim n13 As Integer
         Dim uni1, uni2 As Object
         Dim in1v(100), in2v(100), in3v(100), in4v(100), in5v(100), inwv(100), inwkv(100) As Object
-        Dim inbv(100), inrv(100), incv(100), indv(100), inzv(100) As Object
+        Dim inbv(100), incv(100), indv(100), inzv(100) As Object
         Dim in1(100), in2(100), in3(100), in4(100), in5(100), inw(100), inwk(100) As Long
-        Dim inb(100), inr(100), inc(100), ind(100), inz(100) As Long
+        Dim inb(100), inc(100), ind(100), inz(100) As Long
         Dim temp As String : Dim uout As String, temp1 As String, temp2 As String
         Dim nrem As Integer : Dim leninw As Integer : Dim leninz As Integer
         Dim nncyli As Integer : Dim lennz As Integer, inbit As Integer
@@ -303,7 +303,7 @@ Public Class Form1
         Dim cycles As Single : Dim k As Integer
         Dim lenai As Integer : Dim lenb As Integer : Dim lenr As Integer : Dim n13 As Integer
         Dim uni1, uni2 As Object
-        Dim in1(100), in2(100), in3(100), in4(100), in5(100), in6(100), in7(100) As Long
+        Dim in1(100), in2(100), in3(100), in4(100) As Long
         Dim in1R(100), in2R(100), in3R(100), in4R(100) As Object
         Dim temp As String : Dim temp1 As String : Dim uout As String
         temp = "" : temp1 = "" : uout = ""
@@ -357,7 +357,7 @@ Public Class Form1
         Dim cycles As Integer : Dim k As Integer
         Dim lenai As Integer : Dim incylo As Integer : Dim n13 As Integer
         Dim uni1, uni2 As Object
-        Dim in1(100), in2(100), in3(100), in4(100), in5(100) As Long : Dim inf1(100) As Long : Dim inf2(100) As Long
+        Dim in1(100), in2(100), in3(100) As Long : Dim inf1(100) As Long : Dim inf2(100) As Long
         Dim in1v(100), in2v(100), in3v(100), inf1v(100), inf2v(100) As Object
         Dim temp As String : Dim temp1 As String : Dim temp2 As String : Dim uout As String
         uout = "" : temp = "" : temp1 = "" : temp2 = ""
@@ -506,7 +506,7 @@ L0:     TestIpower = xx
         Dim i As Single
         Dim cycles As Single : Dim k As Integer
         Dim lenai As Integer : Dim uni1, uni2 As Object : Dim n9 As Integer
-        Dim in1(100), in2(100), in3(100), in4(100), in5(100), in6(100), in7(100) As Long
+        Dim in1(100), in2(100), in3(100) As Long
         Dim inm(100), inj(100), inr(100) As Object
         Dim temp As String : Dim uout As String : temp = "" : uout = ""
         cycles = Val(Taddpar1.Text) : k = Val(Tint.Text) : Tn3.Text = "" : l = 0 : lenj = 0 : lenai = 0
@@ -545,7 +545,7 @@ L0:     TestIpower = xx
         Dim i As Single
         Dim cycles As Single : Dim k As Integer
         Dim lenai As Integer : Dim uni1, uni2 As Object : Dim n9 As Integer
-        Dim in1(100), in2(100), in3(100), in4(100), in5(100), in6(100), in7(100) As Long
+        Dim in1(100), in2(100), in3(100) As Long
         Dim inm(100), inj(100), inr(100) As Object
         Dim temp As String : Dim uout As String : temp = "" : uout = ""
         cycles = Val(Tsubpar1.Text) : k = Val(Tint.Text) : Tn3.Text = "" : l = 0 : lenj = 0 : lenai = 0

@@ -6,7 +6,7 @@ Partial Module Module1
     ''' </summary>
     Public Function Test_Int_array(ByVal p1() As Long, ByVal lp1 As Integer, ByVal p2() As Long, ByVal lp2 As Integer)
         'version fara absolut
-        Dim s1 = 1, s2 = 1, sr = 1
+        Dim s1 = 1, s2 = 1
         If p1(lp1) < 0 Then s1 = -1
         If p2(lp2) < 0 Then s2 = -1
         If s1 = 1 And s2 = -1 Then
