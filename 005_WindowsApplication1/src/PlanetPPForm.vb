@@ -65,11 +65,9 @@ Public Class PlanetPPForm
         Dim yy1, dx, dy, dz, rr As Double
         Dim ip, ip1, iproc As Integer
         Dim Nproc As Single = 0 ' Number of processes to run
-        Dim jj As Integer
         Dim Ltime As Integer
         Dim asn As Double
         Ltime = Second(Now)
-        jj = 0
         'master initials
         holdreq = 0
         Atxt = tdeltaT.Text
