@@ -86,7 +86,7 @@ Public Class FGalaxyForm1
         Dim colour As Color
         Dim co As Double, lx As Double, x0 As Double, x1 As Double
         Dim xa As Double, xb As Double, ya As Double, yb As Double, pic1 As Double
-        Dim pic2 As Double, ly As Double, x3 As Double, x00 As Double, y1 As Double
+        Dim ly As Double, x3 As Double, x00 As Double, y1 As Double
         Dim y0 As Double, terms As Integer, y2 As Double
         Dim dy As Double, dx As Double, mulfac As Double, yval As Double
         Dim stpp As Integer, i As Integer, xpnt As Integer
@@ -178,7 +178,6 @@ Public Class FGalaxyForm1
         xval = -0.7
         yval = 0.27
         pic1 = 0.9
-        pic2 = 0
         mulfac = 10000000000.0#
         Me.Text = "Main dx" & Str(Int(dx * mulfac) / mulfac) & " dy" & Str(Int(dy * mulfac) / mulfac) & " xstr1" & Str(Int(xb * mulfac) / mulfac) & " xend1" & Str(Int(xa * mulfac) / mulfac) & " ystr1" & Str(Int(yb * mulfac) / mulfac) & " yend1" & Str(Int(ya * mulfac) / mulfac)
         TBxcenter.Text = (Int(xcenter * mulfac)) / mulfac
@@ -372,16 +371,14 @@ Public Class FGalaxyForm1
         Me.Text = "SETSTANDARD" & Str(picture1) & Str(Int(xstr(picture1) * mulfac) / mulfac) & Str(Int(xend(picture1) * mulfac) / mulfac) & Str(Int(ystr(picture1) * mulfac) / mulfac) & Str(Int(yend(picture1) * mulfac) / mulfac) & "lx*ly" & Str(Int(lx * mulfac) / mulfac)
     End Sub
     Sub GetArgbcolor(ByVal ip As Integer, ByRef argbcolor As Color)
-        Dim ipointer As Integer, iprange As Integer
+        Dim ipointer As Integer
         Dim x As Double, x1 As Double, x2 As Double, factor As Double
         Dim j1 As Integer
-        Dim j As Integer, nc As Integer
+        Dim j As Integer
         Dim rgbx(2) As Integer
         Dim red As Single, green As Single, blue As Single, alpha As Single
 
         ipointer = 5
-        iprange = 1
-        nc = posmax
         x2 = ip - 1
         ' t*exp(-t/280) rises to about 103 at t=280 and then falls back. High iteration counts
         ' therefore land near palette entry 0 again: 3500 maps to about 0.013.
@@ -458,14 +455,10 @@ Public Class FGalaxyForm1
         Application.DoEvents()
         outputfile = System.IO.File.Open(filenm, System.IO.FileMode.Open)
 
-        Dim width2 As Integer
-        Dim ystart As Long
         Dim xcount As Integer
         Dim yhex As String
 
-        ystart = 0
         header(1) = 19778 ' this and the 66 are from the windows standard ("BM" characters in ascii)
-        width2 = width1
         ' Row padding to a multiple of 4 bytes equals width Mod 4. Width 501 gives 1503 bytes plus
         ' 1, which is 1504.
         blank = width1 Mod 4
