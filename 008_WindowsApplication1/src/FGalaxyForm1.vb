@@ -120,7 +120,6 @@ Public Class FGalaxyForm1
         Dim k, ipt, istr, istep As Integer
         Dim argbcolor As Color
 
-        Dim red As Double
         Dim test As Long
         Dim deltax As Double, deltay As Double
 
@@ -220,7 +219,6 @@ Public Class FGalaxyForm1
         x0 = -0.7
         y0 = 0.27
         a1 = 0.9
-        red = 0
         mulfac = 10000000000.0
         ' Values are cut to 10 decimals for display. Int floors, so negative values move down.
         Text = "Main" & " dx" & Str(Int(dx * mulfac) / mulfac) & " dy" & Str(Int(dy * mulfac) / mulfac) & " xstr1" & Str(Int(xstr1 * mulfac) / mulfac) & " xend1" & Str(Int(xend1 * mulfac) / mulfac) & " ystr1" & Str(Int(ystr1 * mulfac) / mulfac) & " yend1" & Str(Int(yend1 * mulfac) / mulfac)
@@ -335,8 +333,7 @@ getout:
                 End If
 
                 '  Data recording begin
-                Dim bitalpha, bitred, bitgreen, bitblue As Single
-                bitalpha = 255
+                Dim bitred, bitgreen, bitblue As Single
                 If saving Then
                     For k = 0 To xmax - 1
                         testblank = 0
@@ -575,11 +572,9 @@ getout:
         Dim temp As Double
         Dim a As Double
         Dim iret(2) As Integer
-        Dim k0, k1, k2 As Integer
+        Dim k0 As Integer
 
         k0 = 5
-        k1 = 1
-        k2 = posmax
         a = ip - 1
         ' a*exp(-a/280) peaks at a = 280 with about 103, so interp stays below about 20.6 and i+1
         ' reaches at most entry 21. Points that never escape (k = 3501) give a of about 0.013 and
@@ -652,7 +647,7 @@ getout:
 
         Dim aig As Double
         Dim flag(13) As Long
-        Dim iend, i As Integer
+        Dim i As Integer
         ' 26 bytes: a 14-byte file header plus a 12-byte core header (flag(8) = 12). The loop
         ' below writes it as 13 little-endian 16-bit words.
         Dim hdrlen As Integer = 54 - 28
@@ -678,13 +673,10 @@ getout:
 
 
         outputfile = System.IO.File.Open(filenm, IO.FileMode.Open)
-        Dim address As Long
 
-        address = 0
 
         ' The low byte goes out first, so the file starts with "B" then "M".
         flag(1) = 256 * Asc("M") + Asc("B")
-        iend = width1
 
         ' Each row must fill a multiple of 4 bytes. Since 3*w mod 4 equals (4 - w mod 4) mod 4,
         ' the padding is w mod 4. A width of 501 gives 1503 + 1 = 1504 bytes.
