@@ -33,7 +33,6 @@ Public Class Form1
     ''' Each click steps the mode 1, 2, 3, 0 and highlights the matching ncycli box.
     ''' </summary>
     Private Sub Ttest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Ttest.Click
-        Dim limit As Integer
         Dim infnam As String
         Dim itest As Integer
         itest = Val(Ttest.Text)
@@ -47,21 +46,17 @@ Public Class Form1
         Select Case itest
 
             Case 1
-                limit = 200
                 infnam = "GCD_array_test"
                 Tncycli1.BackColor = System.Drawing.Color.Yellow
             Case 2
-                limit = 10000
                 infnam = "GCD_array_test 1 & 2"
                 Tncycli1.BackColor = System.Drawing.Color.White
                 Tncycli2.BackColor = System.Drawing.Color.Yellow
             Case 3
-                limit = 1000
                 infnam = "Geta_Mod2_test"
                 Tncycli2.BackColor = System.Drawing.Color.White
                 Tncycli3.BackColor = System.Drawing.Color.Yellow
             Case Else
-                limit = 0
                 infnam = ""
                 ' A typed value above 3 also lands here; the box is cleared, so the next click
                 ' reads 0 and goes to 1.

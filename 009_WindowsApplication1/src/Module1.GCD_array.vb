@@ -274,7 +274,7 @@ Partial Module Module1
         Dim q As Object
         Dim a, b As Object
         Dim xa(100), xb(100), rr(100), rem1(100), quo1(100), lc1, Rem2(100) As Object
-        Dim x1, timealg, timealg2, starttime1, Array_testd, Array_testd2, kp As Object
+        Dim x1, timealg, timealg2, starttime1, Array_testd2, kp As Object
         Dim YY, serialfile As String
         Dim i, j, rep, FILE_SAVE_ As Integer
 
@@ -283,7 +283,6 @@ Partial Module Module1
         lc1 = 0
         kp = 0
 
-        Array_testd = Microsoft.VisualBasic.DateAndTime.Timer
         j = GCD_array_test2
         If j = 0 Then j = 1
         For i = 1 To j

@@ -311,13 +311,11 @@ Partial Module Module1
         Dim r1, r2, r3, r4, r5, r6 As Integer
         Dim r7 As Object
         Dim Lar1() As Object = New Object(ardim) {}
-        Dim Lar2() As Object = New Object(ardim) {}
         Dim Lar3() As Object = New Object(ardim) {}
         Dim Lar4() As Object = New Object(ardim) {}
         Dim Lar5() As Object = New Object(ardim) {}
         Dim Lar6() As Object = New Object(ardim) {}
         Lar1(0) = 0
-        Lar2(0) = 0
         Lar3(0) = 0
         Lar4(0) = 0
         Lar5(0) = 0
@@ -340,7 +338,6 @@ Partial Module Module1
 
         Lar3(1) = 1
         r2 = 1
-        Lar2(1) = 0
         r4 = 1
         two(1) = 2
         ltwo = 1
@@ -402,13 +399,11 @@ Partial Module Module1
         Dim r1, r2, r3, r4, r5, r6 As Integer
         Dim r7 As Object
         Dim Lar1() As Int64 = New Int64(ardim) {}
-        Dim Lar2() As Int64 = New Int64(ardim) {}
         Dim Lar3() As Int64 = New Int64(ardim) {}
         Dim Lar4() As Int64 = New Int64(ardim) {}
         Dim Lar5() As Int64 = New Int64(ardim) {}
         Dim Lar6() As Int64 = New Int64(ardim) {}
         Lar1(0) = 0
-        Lar2(0) = 0
         Lar3(0) = 0
         Lar4(0) = 0
         Lar5(0) = 0
@@ -430,7 +425,6 @@ Partial Module Module1
 
         Lar3(1) = 1
         r2 = 1
-        Lar2(1) = 0
         r4 = 1
         Do
             For i = 0 To ardim
@@ -490,12 +484,9 @@ Partial Module Module1
             ParmX = ParmX * 10
         Next
 
-        Dim allzero
         Dim t1
-        allzero = 0
         t1 = 1
         While t1 + 1 <> t1
-            allzero = allzero + 1
             t1 = t1 * 2
         End While
 

@@ -27,16 +27,11 @@ Partial Module Module1
         Dim rg11 As Integer
         Dim rmjzx As Integer
 
-        Dim par1 As Object
         Dim op As Integer
-        Dim time1 As DateFormat
         Dim oq As Integer
         Dim dtime1 As Object
         Dim net As Object
-        Dim nj As Integer
-        Dim mJ As Object
         Dim par2 As Object
-        Dim pm As Integer
         Dim j1 As Integer
         Dim rcc As Integer
         Dim rbase As Integer
@@ -44,13 +39,9 @@ Partial Module Module1
         Dim tu As Integer
 
         Dim nv As Object
-        Dim untitled As Object
-        Dim db_nmulm As Object
-        Dim fake1 As Integer
         Dim kq As Object
         Dim pm22 As Object
         Dim ipv As Integer
-        Dim kp As Object
         Dim fpm1 As Object
         Dim rk As Integer
         Dim strpm1 As String
@@ -59,9 +50,7 @@ Partial Module Module1
         Dim ntest_pring As Integer
         Dim strs As String
         Dim d1 As Object
-        Dim BinRd As Object
         Dim qq As Long
-        Dim i As Object
         Dim fab As Object
 
         Dim nspp1p2(100) As Object
@@ -101,7 +90,6 @@ Partial Module Module1
         Dim strdtime1 As String = ""
 
         ntest_pring = 0
-        par1 = 0
 
         frontback_test = Val(Form1.Tfrontback.Text)
 
@@ -123,7 +111,6 @@ Partial Module Module1
         Form1.LTestMesg.Text = ""
         rk = Val(Form1.Ttest.Text)
         ' Val reads empty or non-numeric text as 0.
-        fake1 = Val(Form1.Tncycli1.Text)
 
         Form1.LTestMesg.Text = ""
 
@@ -169,12 +156,7 @@ Partial Module Module1
         qq = Val(Form1.Txmax.Text)
 
         nv = 0
-        untitled = 0
-        db_nmulm = 0
-        kp = 0
-        nj = 10
 
-        i = 0
         d1 = 0
         par2 = 0
 
@@ -285,7 +267,6 @@ Partial Module Module1
                 If ntest_pring = 1 Then
                 End If
 
-                time1 = DateAndTime.Timer
                 begin_time1 = DateAndTime.Timer
                 strs = ""
                 strpm1 = ""
@@ -361,7 +342,6 @@ Partial Module Module1
                             If j1 = 1 Then
                             End If
 
-                            mJ = 1
 
                         End If
 
@@ -371,7 +351,6 @@ Partial Module Module1
                             ' Base 2 computes the power and residue once and stores the difference
                             ' in strxy. Later bases reuse it at the Else branch below.
                             If d1 = 2 Then
-                                BinRd = 2
                                 Asci_array(strkq, k, nk, rnk, nn)
 
                                 Modular_2_exp_array(nk, rnk, nnxy, nxy, nmjzx, rmjzx, par2, nn)
@@ -390,7 +369,6 @@ Partial Module Module1
                                     End If
                                 End If
 
-                                mJ = 1
 
                                 If j1 = -1 Then
 
@@ -457,7 +435,6 @@ Partial Module Module1
                         End If
 
 
-                        pm = 0
                         Div_2_array(xx1, rn1, xx2, rx, nk, rnk)
                         ' The branch is taken only when nk(1) is 0 after halving xx1. Each later
                         ' step halves the exponent again and repeats the power test. A 1 in nk(1)
@@ -471,7 +448,6 @@ Partial Module Module1
                             ' "T11" marks that the first power test started. pm counts how many
                             ' halvings were reached.
                             strs = "T11"
-                            pm = 1
                             fpm1 = xx2(1)
                             nbase(1) = d1
                             rbase = 1
@@ -499,7 +475,6 @@ Partial Module Module1
                                         GoTo NextE1
                                     End If
 
-                                    pm = 2
                                     Modular_exp_array(nbase, rbase, xx1, rn1, nnxy, nxy, ncc, rc, par2, nn)
                                     Array_Asci(ncc, rc, strstr1)
                                     If j1 = 1 Then
@@ -518,7 +493,6 @@ Partial Module Module1
                                             GoTo NextE1
                                         End If
 
-                                        pm = 3
                                         Modular_exp_array(nbase, rbase, xx2, rx, nnxy, nxy, ncc, rc, par2, nn)
                                         Array_Asci(ncc, rc, strstr1)
                                         If j1 = 1 Then
@@ -535,7 +509,6 @@ Partial Module Module1
                                                 GoTo NextE1
                                             End If
 
-                                            pm = 4
 
                                             Modular_exp_array(nbase, rbase, xx1, rn1, nnxy, nxy, ncc, rc, par2, nn)
                                             Array_Asci(ncc, rc, strstr1)

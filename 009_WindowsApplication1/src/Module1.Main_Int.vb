@@ -4,15 +4,13 @@ Partial Module Module1
         Dim pm1, pm2 As Int64, pm1_len As Int32, pm2_len As Int32, h As Int32, cpow_max As Int32
         Dim test, n_testpriem, n_array_logic, loopc As Int32
         Dim frontback
-        Dim i, roundi As Integer, loop_time As Int32
+        Dim roundi As Integer
         Dim mp_length, qq_length As Int32
         Dim str1, day1 As String
         Dim StartTime, endTime, dtime
-        Dim tmp As DateFormat
-        Dim friends_test As Int32, dkan
-        Dim hp, hy, names, pow_break, tmp2
-        Dim t_test, dt_test, tt_test, t1_t, k_start
-        Dim hj, hr, k, index_max As Int32
+        Dim friends_test As Int32
+        Dim hp, hy, pow_break
+        Dim hj, hr, k As Int32
         Dim dmod_length, r1_length, dmod1_length, p_length, pq As Int32
         Dim dda_length, np1_length, ddia_length, ddai_length, x0_length As Int32
         Dim ibase_length, ymod_length As Int32
@@ -26,7 +24,7 @@ Partial Module Module1
         Dim ddia_asci As String = "", p1_asci As String = "", q2_asci As String = "", pq_asci As String = ""
         Dim y3 As String = "", y1 As String = "", y2 As String = "", DTime_asci As String = ""
 
-        friends_test = 0 : dkan = 0
+        friends_test = 0
 
         frontback_test = Val(Form1.Tfrontback.Text)
         n_array_logic = Val(Form1.TArray_Logic.Text)
@@ -42,7 +40,6 @@ Partial Module Module1
         GCD_Int_array_test = 0 : GCD_Int_array_test2 = 0 : Geta_mod2_Int_array_test = 0
         Form1.LTestMesg.Text = ""
         test = Val(Form1.Ttest.Text)
-        loop_time = Val(Form1.Tncycli1.Text)
         Form1.LTestMesg.Text = ""
 
         Form1.Tpm11.Text = "0" : Form1.Tpm22.Text = "0"
@@ -73,8 +70,6 @@ Partial Module Module1
         direction = Form1.Tdirection.Text
         xmax = Val(Form1.Txmax.Text)
 
-        t_test = 0 : dt_test = 0 : tt_test = 0 : t1_t = 0
-        index_max = 10 : k_start = 0
         frontback = 0 : pow_break = 0
 
         ' A nonzero remainder converts to True, so only an even value is changed. The array logic
@@ -154,7 +149,6 @@ Partial Module Module1
             Application.DoEvents()
             If (friends_test = 1) Then
             End If
-            tmp = Timer
 
             StartTime = Timer
             day1 = "" : str1 = ""
@@ -214,12 +208,10 @@ Partial Module Module1
 
                         If loopc = 1 Then
                         End If
-                        names = 1 'This is to omit display in form2
 
                     End If
                     If (cpow_max = 3) Then
                         If frontback = 2 Then
-                            tmp2 = 2
                             Asci_Int_array(Nk_asci, hj, Nk, k, h)
                             Modular_2_exp_Int_array(Nk, k, pn, mp_length, x0, x0_length, pow_break, h)
                             Array_Int_Asci(x0, x0_length, q_asci)
@@ -231,7 +223,6 @@ Partial Module Module1
                                 If loopc = 1 Then
                                 End If
                             End If
-                            names = 1
 
                             If loopc = -1 Then
                                 Geta_mod2_Int_Array(dmod, dmod_length, r1, r1_length, pn, mp_length, h)
@@ -274,7 +265,6 @@ Partial Module Module1
                         End If
                     End If
 
-                    i = 0
                     ' Nk(1) is the remainder of p / 2. The strong test runs only for an even p; an
                     ' odd p falls through to "T3".
                     Div_2_Int_array(p, p_length, yp, pq, Nk, k)
@@ -282,7 +272,7 @@ Partial Module Module1
                         Array_Int_Asci(p, p_length, pq_asci)
                         If loopc = 1 Then
                         End If
-                        day1 = "T11" : i = 1
+                        day1 = "T11"
                         hy = yp(1)
                         ibase(1) = frontback
                         ibase_length = 1
@@ -307,7 +297,7 @@ Partial Module Module1
                                 ' pq_asci = p / 2 in asci
                                 Div_2_Int_array(yp, pq, p, p_length, Nk, k)
                                 If (Nk(1) = 1) Then GoTo not_PSP
-                                i = 2 'Strong PSP test
+                                'Strong PSP test
                                 Modular_exp_Int_array(ibase, ibase_length, p, p_length, pn, mp_length, ymod, ymod_length, pow_break, h)
                                 Array_Int_Asci(ymod, ymod_length, y3)
                                 If (loopc = 1) Then
@@ -318,7 +308,6 @@ Partial Module Module1
                                     Array_Int_Asci(p, p_length, pq_asci)
                                     Div_2_Int_array(p, p_length, yp, pq, Nk, k)
                                     If (Nk(1) = 1) Then GoTo not_PSP
-                                    i = 3
                                     Modular_exp_Int_array(ibase, ibase_length, yp, pq, pn, mp_length, ymod, ymod_length, pow_break, h)
                                     Array_Int_Asci(ymod, ymod_length, y3)
                                     If (loopc = 1) Then
@@ -329,7 +318,6 @@ Partial Module Module1
                                         Array_Int_Asci(yp, pq, pq_asci)
                                         Div_2_Int_array(yp, pq, p, p_length, Nk, k)
                                         If (Nk(1) = 1) Then GoTo not_PSP
-                                        i = 4
                                         Modular_exp_Int_array(ibase, ibase_length, p, p_length, pn, mp_length, ymod, ymod_length, pow_break, h)
                                         Array_Int_Asci(ymod, ymod_length, y3)
                                         If loopc = 1 Then

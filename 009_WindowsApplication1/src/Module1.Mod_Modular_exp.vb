@@ -124,7 +124,7 @@ Partial Module Module1
 
         ' ln3 is hightest index number
 
-        Dim expp1(0 To 100), expp2(0 To 100), temp1(0 To 100), baset(0 To 100), temp2(0 To 100), temp3(0 To 100)
+        Dim expp1(0 To 100), expp2(0 To 100), baset(0 To 100), temp3(0 To 100)
         Dim expp2t, baset2
         Dim r2t, t3 As Single
 
@@ -135,9 +135,7 @@ Partial Module Module1
         s1 = ""
         s2 = ""
 
-        temp1(1) = 1
         lone = 1
-        temp2(1) = 2
         ltwo = 1
 
         ' Arrays are references even when passed ByVal, so the exponent and base are copied before

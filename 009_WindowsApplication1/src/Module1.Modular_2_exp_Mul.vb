@@ -285,10 +285,9 @@ Partial Module Module1
     ''' Sets p2 = 2 * p1 and returns its length in lp2.
     ''' </summary>
     Sub Mul_2_array(ByVal p1() As Object, ByVal lp1 As Object, ByVal p2() As Object, ByRef lp2 As Object)
-        Dim mask, l, pm1, carry, carry1, modulo As Object
+        Dim mask, l, carry, carry1, modulo As Object
         Dim p3(100) As Long
         mask = 0
-        pm1 = lp1
         ' Goes to lp1+1 so a carry out of the top limb gets its own limb. With pow = 10, the limbs
         ' 5,7 (75) become 0,5,1 (150).
         For l = 1 To lp1 + 1

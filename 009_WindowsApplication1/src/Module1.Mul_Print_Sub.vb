@@ -367,7 +367,6 @@ Partial Module Module1
     End Sub
     Sub Print_Int_array(ByVal a As String, ByVal p1() As Long, ByVal lp1 As Integer)
         Dim str1 As String
-        Dim str1len As Object
         Dim rptr As Object
         Dim out As String = a + " "
         rptr = 0
@@ -376,7 +375,6 @@ Partial Module Module1
                 rptr = 1
                 str1 = Str(p1(i1))
 
-                str1len = Len(str1)
                 out = out + Str(i1) + str1
             End If
         Next

@@ -93,7 +93,7 @@ Partial Module Module1
         ' seperates the number and tries not to use near 15 digitis of precision
 
         Dim smask As String, schar As String = "", nmask As Integer
-        Dim ls, dmask, p, j, idn, f As Integer
+        Dim ls, dmask, p, j, idn As Integer
         Dim tens As Double, z As String = "                    "
         Dim restchar As String = "000000000", restfpt As String
         Dim bug As Integer = 0
@@ -170,12 +170,11 @@ Partial Module Module1
             out = schar
         End If
 
-        f = Len(out)
     End Sub
     Sub XAMODN(ByVal x, ByVal a, ByVal n, ByRef xsave, ByRef lc, ByRef ierr)
-        Dim aitken(), errs(), mxtm As Object
+        Dim aitken(), errs() As Object
 
-        Dim im3, m, i As Object, tsave, delta, aa, ster2
+        Dim im3, m As Object, tsave, delta, aa, ster2
 
         ReDim aitken(52)
         ReDim errs(52)
@@ -208,9 +207,7 @@ Partial Module Module1
             Else : xs = MODDP(xs, xs, n, aa)
 
                 If (aa) > 0 Then
-                    i = 4
                 End If
-                mxtm = xs * xs
 
                 lc += 1
                 ster2 = ster2 * 2
@@ -251,7 +248,6 @@ Partial Module Module1
                 xsave = MODDP(xsave, xs, n, aa)
 
                 If (aa) > 0 Then
-                    i = 4
                 End If
 
                 lc += 1
