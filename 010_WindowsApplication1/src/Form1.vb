@@ -13,8 +13,8 @@ Public Class Form1
         Dim uni1, uni2 As Object
         Dim in10(100), in11(100), in100(100) As Object
         Dim in1(100), in2(100), in3(100) As Long
-        Dim temp As String : Dim uout As String : Dim uout1 As String
-        temp = "" : uout = "" : uout1 = ""
+        Dim temp As String : Dim uout As String
+        temp = "" : uout = ""
         ' Val reads only the leading number, so "100x" gives 100 and an empty box gives 0. With 0,
         ' or a negative value, the For loop below runs no passes.
         cycles = Val(Tmulpar1.Text)
@@ -121,8 +121,8 @@ Public Class Form1
         Dim uni1, uni2 As Object
         Dim in2v(100), in1v(100), inbv(100), in6v(100) As Object
         Dim in1(100), inb(100), in2(100), in6(100) As Long
-        Dim temp, tempq, tempr, tempm As String : Dim ctemp As String : Dim uout As String
-        uout = "" : ctemp = "" : tempq = "" : tempr = "" : temp = "" : tempm = ""
+        Dim temp, tempq, tempr, tempm As String : Dim uout As String
+        uout = "" : tempq = "" : tempr = "" : temp = "" : tempm = ""
         cycles = Val(Tdivpar1.Text)
         k = Val(Tint.Text)
         Tn4.Text = "" : Tn5.Text = ""
@@ -188,9 +188,9 @@ Public Class Form1
         Dim lenai As Integer : Dim uni1, uni2 As Object : Dim lena As Integer : Dim lensa As Integer : Dim n9 As Integer
         Dim in1v(100), in2v(100), in3v(100), insav(100), insbv(100) As Object
         Dim in1(100), in2(100), in3(100), insa(100), insb(100) As Long
-        Dim temp As String : Dim ctemp As String : Dim uout As String : Dim tempc As String : Dim tempa As String
+        Dim temp As String : Dim uout As String : Dim tempc As String : Dim tempa As String
         Dim tempb As String
-        uout = "" : temp = "" : tempc = "" : tempa = "" : tempb = "" : ctemp = ""
+        uout = "" : temp = "" : tempc = "" : tempa = "" : tempb = ""
         cycles = Val(Tsqrpar1.Text) : k = Val(Tint.Text)
         If k = 0 Then Tsqrpar2.Text = "" Else Tsqrpar21.Text = ""
         Tn4.Text = "" : Tn5.Text = ""

@@ -8,8 +8,8 @@ Partial Module Module1
     ''' </summary>
     Public Sub GETPRIEM_array(ByVal in1() As Object, ByVal lin1 As Object, ByRef out1() As Object, ByRef lout1 As Object)
         Dim A(100) As Object
-        Dim nn, telli, lsq, rest, lrem, lquo As Integer
-        Dim resto(100), sq(100), two22(100), resto22(100) As Object
+        Dim nn, telli, lsq, lrem, lquo As Integer
+        Dim resto(100), sq(100), resto22(100) As Object
         Dim as1, as2, as11, as22, as3, ch1, ch2 As String
         Dim ip As Object
         Dim ii As Integer
@@ -17,7 +17,6 @@ Partial Module Module1
         Dim resto1(100) As Object
 
         A(0) = 0
-        two22(0) = 0
         resto1(0) = 0
         sq(0) = 0
         resto(0) = 0
@@ -43,8 +42,6 @@ Partial Module Module1
         'ARXIZOUME
         resto(1) = 1
         telli = 1
-        two22(1) = 0
-        rest = 1
         ' Writes the shared module array two as the one-digit step 2, used both for the divisor
         ' and for the candidate.
         two(1) = 2
@@ -115,8 +112,8 @@ TELOS3:
     Public Sub GETPRIEM_Int_array(ByVal in1() As Int64, ByVal lin1 As Integer, ByRef out1() As Int64, ByRef lout1 As Int64)
 
         Dim A(100) As Int64
-        Dim nn, telli, lsq, rest, lrem, lquo As Integer
-        Dim resto(100), sq(100), two22(100), resto22(100) As Int64
+        Dim nn, telli, lsq, lrem, lquo As Integer
+        Dim resto(100), sq(100), resto22(100) As Int64
         Dim as1, as2, as11, as22, as3, ch1, ch2 As String
         Dim ip As Object
         Dim ii As Integer
@@ -124,7 +121,6 @@ TELOS3:
         Dim resto1(100) As Int64
 
         A(0) = 0
-        two22(0) = 0
         resto1(0) = 0
         sq(0) = 0
         resto(0) = 0
@@ -148,8 +144,6 @@ TELOS3:
         'ARXIZOUME
         resto(1) = 1
         telli = 1
-        two22(1) = 0
-        rest = 1
 DOSURE:
         'EDW ARXIZOUME NA PAEIS CH=CH^2 MO TOU 
         For ii = 0 To ardim : resto(ii) = 0 : Next
@@ -395,15 +389,13 @@ TELOS3:
         Dim asci As String
         Dim ip As Integer
 
-        Dim two4(100), p(100), one4(100), base33(100), mum(100), prod(100) As Object
+        Dim p(100), base33(100), mum(100), prod(100) As Object
         Dim asci1 As String
 
         asci = ""
         asci1 = ""
         trep = 0
-        one4(1) = 1
         lone = 1
-        two4(1) = 2
         ltwo = 1
 
         For ip = 0 To ardim

@@ -274,7 +274,7 @@ Partial Module Module1
     ''' </summary>
     Sub Mul_C_Int_array(ByVal p1() As Int64, ByVal lp1 As Integer, ByVal p2 As Int64, ByVal out1() As Int64, ByRef lout1 As Integer)
 
-        Dim q0 As Int64, min, max As Integer, min1 As Integer, temp1() As Int64 = New Int64(100) {}
+        Dim q0 As Int64, min, max As Integer, temp1() As Int64 = New Int64(100) {}
 
         Dim temp, q1, q2, error1 As Int64, tem1, tem2
 
@@ -305,7 +305,7 @@ Partial Module Module1
         Next
 
         For i = 1 To lp1
-            min = i : min1 = i
+            min = i
             temp = p1(i) * p2
             temp1(min) = temp1(min) + temp
             temp = temp1(min)
@@ -446,10 +446,9 @@ Partial Module Module1
 
         Dim p4(ardim) As Object, i As Integer
 
-        Dim emp As Object, debug As Object
+        Dim debug As Object
 
         debug = 0
-        emp = 1
 
         ' All of p2 up to ardim is copied, so p2 needs at least ardim + 1 elements. Only the
         ' copy's top group is negated, so p2 is left unchanged.
@@ -474,10 +473,9 @@ Partial Module Module1
 
         Dim p4(ardim) As Int64, i As Integer
 
-        Dim emp As Object, debug As Object
+        Dim debug As Object
 
         debug = 0
-        emp = 1
 
         ' p2 needs at least ardim + 1 elements. It is left unchanged.
         For i = 0 To ardim
@@ -506,7 +504,7 @@ Partial Module Module1
         Dim min As Integer, max As Integer, temp1(ardim) As Object
         Dim temp2(ardim) As Object, temp_out(ardim) As Object
         Dim error_out(ardim) As Object, i As Integer, Lex As Object, Lex_tem As Object, cond As Object
-        Dim cond3 As Object, cond4 As Object
+        Dim cond4 As Object
         Dim j_sq As Integer, max_sq As Integer, min_rem As Integer
         Dim pflag As Object
         Dim debug As Integer = 0
@@ -516,7 +514,7 @@ Partial Module Module1
         Lcs = 0
         Lex = 0 : Lex_tem = 0
 
-        cond3 = 0 : cond4 = 0
+        cond4 = 0
         ' The root has half as many groups, rounded up. lin = 3 and lin = 4 both give max = 2.
         max = Int(lin / 2 + 0.5)
 

@@ -297,7 +297,7 @@ Partial Module Module1
 
     Public Sub Print_Int_array(ByVal a As String, ByVal p1() As Long, ByVal lp1 As Integer)
         Dim s1 As String
-        Dim f, Lstemp As Object
+        Dim f As Object
         Dim itemp As String
         s1 = a + " "
         f = 0
@@ -305,7 +305,6 @@ Partial Module Module1
             If p1(i) <> 0 Or f = 1 Then
                 f = 1
                 itemp = Str(p1(i))
-                Lstemp = Len(itemp)
                 s1 = s1 + Str(i) + itemp
             End If
         Next i
@@ -317,10 +316,9 @@ Partial Module Module1
     ''' </summary>
     Public Function Test_array(ByVal p1() As Object, ByVal lp1 As Object, ByVal p2() As Object, ByVal lp2 As Object)
         Dim i As Object
-        Dim sga, sgb, sgc As Object
+        Dim sga, sgb As Object
         sga = 1
         sgb = 1
-        sgc = 1
         If p1(lp1) < 0 Then sga = -1
         If p2(lp2) < 0 Then sgb = -1
         If sga = 1 And sgb = -1 Then

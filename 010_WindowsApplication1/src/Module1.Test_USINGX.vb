@@ -162,7 +162,6 @@ Partial Module Module1
         Dim sn As String, snx As String = ""
         Dim xx As Double
         Dim xn As Integer
-        Dim xb As Integer
         Dim xm As Integer = 0 'update lp is done otherwise
         Dim vir As String
         Dim j As Integer
@@ -245,7 +244,6 @@ Partial Module Module1
             out = sn
         End If
 
-        xb = Len(out)
     End Sub
     ''' <summary>
     ''' The result x^a mod n goes to xsave. lc counts squarings and multiplications.
@@ -257,7 +255,7 @@ Partial Module Module1
         '- 393 orders and generators for systems of residue classes
         '- 400,Computing of primitive roots in arbitrary finite fields.
         Dim prin(52), abse(52) ' echt max 50 pentru adn
-        Dim u, k, ier, dif, ra, q, abi, ip
+        Dim u, k, ier, dif, q, abi, ip
 
         ip = 0
         lc = 0
@@ -283,7 +281,6 @@ Partial Module Module1
             Else
                 xs = MODDP(xs, xs, n, ier)
                 If ier > 0 Then ierr = 4
-                ra = xs * xs
                 lc = lc + 1  ' parcurgerea aici ; asta e de fapt exponentul
                 abi = abi * 2
             End If
