@@ -1,5 +1,3 @@
-Imports System.ComponentModel
-
 Public Class PlanetPPForm
     ''' <summary>
     ''' Untyped arrays hold Object, so arithmetic on them is late-bound. Index 0 is the sun, 1..idim
