@@ -445,8 +445,7 @@ Partial Module Module1
                             Array_Asci(xx1, rn1, strq)
                             If j1 = 1 Then
                             End If
-                            ' "T11" marks that the first power test started. pm counts how many
-                            ' halvings were reached.
+                            ' "T11" marks that the first power test started.
                             strs = "T11"
                             fpm1 = xx2(1)
                             nbase(1) = d1
